@@ -1,0 +1,8 @@
+Imports DevExpress.XtraReports.UI
+
+''' <summary>
+''' Layout is built in InitializeComponent; its data cells get no text there.
+''' </summary>
+Public Class RIndentSummary
+
+End Class
