@@ -140,7 +140,7 @@ Partial Public Class DownloadCSV
 
             ErrorCheck = "6"
             TitleName = "<br/>" + "Indent List Report"
-            PageTitle = Helper.GetGridTitle(Con, TitleName, ZoneCode, ZoneName, regionCode, RegionName, StoreCode, StoreName)
+            PageTitle = IndentHelper.GetGridTitle(Con, TitleName, ZoneCode, ZoneName, regionCode, RegionName, StoreCode, StoreName)
             Me.PageTitle = PageTitle + "<br/>" + "From : " + Format(CDate(fromDate), "dd/MM/yyyy") + "&nbsp;&nbsp;&nbsp;" + "To : " + Format(CDate(toDate), "dd/MM/yyyy")
             PageTitle = PageTitle.Replace("<br/>", vbCrLf)
             PageTitle = PageTitle.Replace("&nbsp;", " ")

@@ -5,4 +5,8 @@ Imports DevExpress.XtraReports.UI
 ''' </summary>
 Public Class RIndentSummary
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
 End Class

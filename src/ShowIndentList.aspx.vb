@@ -28,7 +28,6 @@ Imports System.Math
 Imports AutoSuggestBox
 Imports DevExpress.XtraPrinting.BrickStyle
 Imports DevExpress.Utils
-Imports System.Collections.IEnumerator
 
 Public Class ShowIndentList
     Inherits System.Web.UI.Page
