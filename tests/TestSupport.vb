@@ -1,0 +1,121 @@
+Imports System.Data.Common
+Imports System.IO
+Imports System.Net
+Imports System.Net.Http
+Imports System.Web
+Imports System.Web.Hosting
+Imports System.Web.SessionState
+Imports Fennoren.Web.Help
+
+''' <summary>
+''' The database and web host that scripts/test.sh starts (scripts/start.sh): SHOPAID_CONNECTION
+''' and BASE_URL name them. Each test makes its own rows with codes of its own.
+''' </summary>
+Public Module Db
+    Public Function Open() As DbConnection
+        Dim Con As DbConnection = Helper.GetConnection()
+        Con.Open()
+        Return Con
+    End Function
+
+    ''' <summary>Runs SQL whose @p0, @p1 … take the given values.</summary>
+    Public Function Exec(ByVal Sql As String, ParamArray Values As Object()) As Integer
+        Using Con As DbConnection = Open()
+            Return Command(Con, Sql, Values).ExecuteNonQuery()
+        End Using
+    End Function
+
+    Public Function Scalar(ByVal Sql As String, ParamArray Values As Object()) As Object
+        Using Con As DbConnection = Open()
+            Return Command(Con, Sql, Values).ExecuteScalar()
+        End Using
+    End Function
+
+    Private Function Command(ByVal Con As DbConnection, ByVal Sql As String, ByVal Values As Object()) As DbCommand
+        Dim Cmd As DbCommand = Fennoren.Factory.CreateCommand(Con)
+        Cmd.CommandText = Sql
+        For I As Integer = 0 To Values.Length - 1
+            Cmd.Parameters.Add(Fennoren.Factory.CreateParameter(Con, "p" & I, Values(I)))
+        Next
+        Return Cmd
+    End Function
+
+    ''' <summary>A store (and its zone, region, type, cluster and brand rows, made when missing).</summary>
+    Public Sub AddStore(ByVal Code As Integer, ByVal Name As String, Optional ByVal RegionCode As Integer = 1, Optional ByVal ZoneCode As Integer = 1, Optional ByVal IsWarehouse As Boolean = False, Optional ByVal WarehouseCode As Integer = 0, Optional ByVal BrandCode As Integer = 0, Optional ByVal TypeCode As Integer = 0, Optional ByVal ClusterCode As Integer = 0)
+        Exec("INSERT IGNORE INTO Zones VALUES (@p0, CONCAT('Zone ', @p0))", ZoneCode)
+        Exec("INSERT IGNORE INTO Regions VALUES (@p0, CONCAT('Region ', @p0), @p1)", RegionCode, ZoneCode)
+        If TypeCode <> 0 Then Exec("INSERT IGNORE INTO StoreTypes VALUES (@p0, CONCAT('Type ', @p0))", TypeCode)
+        If ClusterCode <> 0 Then Exec("INSERT IGNORE INTO StoreClusters VALUES (@p0, CONCAT('Cluster ', @p0))", ClusterCode)
+        If BrandCode <> 0 Then Exec("INSERT IGNORE INTO StoreBrands VALUES (@p0, CONCAT('Brand ', @p0))", BrandCode)
+        Exec("INSERT INTO Stores (StoreCode, StoreName, StoreAbbrevation, RegionCode, StoreTypeCode, StoreClusterCode, StoreBrandCode, IsWarehouse, WarehouseCode, Address1, CityName, Pincode) " &
+             "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, 'Addr 1', 'City', '600001')", Code, Name, "S" & Code, RegionCode, TypeCode, ClusterCode, BrandCode, IsWarehouse, WarehouseCode)
+    End Sub
+
+    Public Sub AddUser(ByVal Name As String, ByVal StoreCode As Integer, Optional ByVal Level As Integer = 0, Optional ByVal CanExport As Integer = 1)
+        Exec("INSERT INTO Users VALUES (@p0, @p1, @p2, @p3)", Name, StoreCode, Level, CanExport)
+    End Sub
+
+    ''' <summary>Runs Body inside a fake request whose session holds UserStore.</summary>
+    Public Sub InRequest(ByVal UserStore As Object, ByVal Body As Action)
+        Dim Context As New HttpContext(New SimpleWorkerRequest("/", Path.GetTempPath(), "x.aspx", "", New StringWriter()))
+        SessionStateUtility.AddHttpSessionStateToContext(Context, New HttpSessionStateContainer("t", New SessionStateItemCollection(), New HttpStaticObjectsCollection(), 20, True, HttpCookieMode.UseCookies, SessionStateMode.InProc, False))
+        Context.Session("UserStore") = UserStore
+        Dim Saved As HttpContext = HttpContext.Current
+        HttpContext.Current = Context
+        Try
+            Body()
+        Finally
+            HttpContext.Current = Saved
+        End Try
+    End Sub
+End Module
+
+''' <summary>A browser session on the web host that scripts/test.sh started.</summary>
+Public Class Browser
+    Public ReadOnly Client As HttpClient
+
+    Public Sub New()
+        Client = New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer(), .AllowAutoRedirect = False})
+        Client.BaseAddress = New Uri(If(Environment.GetEnvironmentVariable("BASE_URL"), "http://127.0.0.1:8080/"))
+    End Sub
+
+    Public Function [Get](ByVal Url As String) As HttpResponseMessage
+        Return Client.GetAsync(Url).Result
+    End Function
+
+    Public Function GetText(ByVal Url As String) As String
+        Return [Get](Url).Content.ReadAsStringAsync().Result
+    End Function
+
+    Public Function Post(ByVal Url As String, ByVal Fields As IDictionary(Of String, String)) As HttpResponseMessage
+        Return Client.PostAsync(Url, New FormUrlEncodedContent(Fields)).Result
+    End Function
+
+    Public Function PostText(ByVal Url As String, ByVal Fields As IDictionary(Of String, String)) As String
+        Return Post(Url, Fields).Content.ReadAsStringAsync().Result
+    End Function
+
+    ''' <summary>The value of a hidden or text input in a page.</summary>
+    Public Shared Function InputValue(ByVal Html As String, ByVal Id As String) As String
+        Dim M = Text.RegularExpressions.Regex.Match(Html, "<input[^>]*id=""" & Id & """[^>]*>")
+        If Not M.Success Then Return Nothing
+        Dim V = Text.RegularExpressions.Regex.Match(M.Value, "value=""([^""]*)""")
+        Return If(V.Success, HttpUtility.HtmlDecode(V.Groups(1).Value), "")
+    End Function
+
+    ''' <summary>Posts a page back to itself with its view state, pressing the named button.</summary>
+    Public Function PostBack(ByVal Url As String, ByVal Html As String, ByVal Button As String, Optional ByVal Extra As IDictionary(Of String, String) = Nothing) As HttpResponseMessage
+        Dim Fields As New Dictionary(Of String, String)
+        For Each Name In New String() {"__VIEWSTATE", "__VIEWSTATEGENERATOR", "__EVENTVALIDATION"}
+            Dim V = InputValue(Html, Name)
+            If V IsNot Nothing Then Fields(Name) = V
+        Next
+        If Button IsNot Nothing Then Fields(Button) = Button
+        If Extra IsNot Nothing Then
+            For Each Pair In Extra
+                Fields(Pair.Key) = Pair.Value
+            Next
+        End If
+        Return Post(Url, Fields)
+    End Function
+End Class
