@@ -41,8 +41,8 @@ Namespace Fennoren.Web.Help
             Dim Table As New DataTable
             Using Con As DbConnection = GetConnection()
                 Dim Cmd As DbCommand = Factory.CreateCommand(Con)
-                Cmd.CommandText = "SELECT u.UserName, u.DataAccessLevel, u.StoreCode, s.StoreName, z.ZoneCode, z.ZoneName, r.RegionCode, r.RegionName, " &
-                    "t.StoreTypeCode, t.StoreTypeName, c.StoreClusterCode, c.StoreClusterName, b.StoreBrandCode, b.StoreBrandName " &
+                Cmd.CommandText = "SELECT u.UserName, u.DataAccessLevel, u.StoreCode, s.StoreName, r.ZoneCode, z.ZoneName, s.RegionCode, r.RegionName, " &
+                    "s.StoreTypeCode, t.StoreTypeName, s.StoreClusterCode, c.StoreClusterName, s.StoreBrandCode, b.StoreBrandName " &
                     "FROM Users u LEFT JOIN Stores s ON s.StoreCode = u.StoreCode LEFT JOIN Regions r ON r.RegionCode = s.RegionCode " &
                     "LEFT JOIN Zones z ON z.ZoneCode = r.ZoneCode LEFT JOIN StoreTypes t ON t.StoreTypeCode = s.StoreTypeCode " &
                     "LEFT JOIN StoreClusters c ON c.StoreClusterCode = s.StoreClusterCode LEFT JOIN StoreBrands b ON b.StoreBrandCode = s.StoreBrandCode " &
@@ -53,22 +53,10 @@ Namespace Fennoren.Web.Help
             Session.Clear()
             If Table.Rows.Count = 0 Then Return
             Dim Row As DataRow = Table.Rows(0)
-            Session("LoggedUser") = Row("UserName")
-            Session("DataAccessLevel") = Row("DataAccessLevel")
-            Session("UserStore") = Row("StoreCode")
-            Session("UserStoreName") = Row("StoreName")
-            Session("UserZone") = Row("ZoneCode")
-            Session("UserZoneName") = Row("ZoneName")
-            Session("UserRegion") = Row("RegionCode")
-            Session("UserRegionName") = Row("RegionName")
-            Session("UserStoreType") = Row("StoreTypeCode")
-            Session("UserStoreTypeName") = Row("StoreTypeName")
-            Session("UserStoreCluster") = Row("StoreClusterCode")
-            Session("UserStoreClusterName") = Row("StoreClusterName")
-            Session("UserStoreBrand") = Row("StoreBrandCode")
-            Session("UserStoreBrandName") = Row("StoreBrandName")
-            For Each Key As String In New String() {"UserStore", "UserZone", "UserRegion", "UserStoreType", "UserStoreCluster", "UserStoreBrand"}
-                If IsDBNull(Session(Key)) Then Session(Key) = Nothing
+            Dim Keys As String() = {"LoggedUser", "DataAccessLevel", "UserStore", "UserStoreName", "UserZone", "UserZoneName", "UserRegion", "UserRegionName",
+                "UserStoreType", "UserStoreTypeName", "UserStoreCluster", "UserStoreClusterName", "UserStoreBrand", "UserStoreBrandName"}
+            For I As Integer = 0 To Keys.Length - 1
+                Session(Keys(I)) = If(IsDBNull(Row(I)), Nothing, Row(I))
             Next
         End Sub
 

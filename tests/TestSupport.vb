@@ -97,7 +97,8 @@ Public Class Browser
 
     ''' <summary>The value of a hidden or text input in a page.</summary>
     Public Shared Function InputValue(ByVal Html As String, ByVal Id As String) As String
-        Dim M = Text.RegularExpressions.Regex.Match(Html, "<input[^>]*id=""" & Id & """[^>]*>")
+        Dim Attrs As String = "(?:[^""'>]|""[^""]*""|'[^']*')*"
+        Dim M = Text.RegularExpressions.Regex.Match(Html, "<input" & Attrs & "id=""" & Id & """" & Attrs & ">")
         If Not M.Success Then Return Nothing
         Dim V = Text.RegularExpressions.Regex.Match(M.Value, "value=""([^""]*)""")
         Return If(V.Success, HttpUtility.HtmlDecode(V.Groups(1).Value), "")
