@@ -181,8 +181,8 @@ Partial Public Class IndentHelper
         ' These values are declared once for the whole result set and are not reset for each
         ' row. When a column is NULL in one row, that row's tax is computed with the value
         ' left over from an earlier row, or zero if no earlier row had one.
-        Dim iTaxPercentOnMRP As Integer
-        Dim iTaxPercentOnPurchasePrice As Integer
+        Dim iTaxPercentOnMRP As Double
+        Dim iTaxPercentOnPurchasePrice As Double
         Dim iOrdered As Integer = 0
         Dim dVatValue As Double = 0.0
         Dim dMRP As Double = 0.0
@@ -213,8 +213,6 @@ Partial Public Class IndentHelper
                     ' is used in the tax: 12.3456 becomes "12.35" and then 12.35.
                     If Read.IsDBNull(Read.GetOrdinal("MRP")) = False Then dMRP = Format(Read.GetValue(Read.GetOrdinal("MRP")), "FIXED")
                     If Read.IsDBNull(Read.GetOrdinal("PurchasePrice")) = False Then dPurchasePrice = Format(Read.GetValue(Read.GetOrdinal("PurchasePrice")), "FIXED")
-                    ' Assigning to an Integer rounds any fraction to a whole percentage using
-                    ' banker's rounding, so 12.5 becomes 12 and 13.5 becomes 14.
                     If Read.IsDBNull(Read.GetOrdinal("LocalSalesTax")) = False Then iTaxPercentOnPurchasePrice = Read.GetValue(Read.GetOrdinal("LocalSalesTax"))
                     If Read.IsDBNull(Read.GetOrdinal("TaxOnMRP")) = False Then iTaxPercentOnMRP = Read.GetValue(Read.GetOrdinal("TaxOnMRP"))
                     If Read.IsDBNull(Read.GetOrdinal("Ordered")) = False Then iOrdered = Read.GetValue(Read.GetOrdinal("Ordered"))
