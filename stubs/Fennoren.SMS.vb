@@ -14,7 +14,7 @@ Namespace Fennoren.Shopaid.Interfaces
     End Interface
 
     Public Class SMSFactory
-        ''' <summary>An SMS for one transaction, its text made from the format text.</summary>
+        ''' <summary>An SMS for one transaction with the format text as its text.</summary>
         Public Shared Function PlugSMS(ByVal FormatText As String) As ITransactionSMS
             Return New OutboxSMS With {.FormatText = FormatText}
         End Function
@@ -29,17 +29,12 @@ Namespace Fennoren.Shopaid.Interfaces
         Public Property TransactionNumber As Integer Implements ITransactionSMS.TransactionNumber
         Public Property TransactionSeries As String Implements ITransactionSMS.TransactionSeries
 
-        ''' <summary>The format text with {StoreCode}, {TerminalNumber}, {Date}, {Series} and {Number} filled in.</summary>
-        Public Function MessageText() As String
-            Return FormatText.Replace("{StoreCode}", CStr(StoreCode)).Replace("{TerminalNumber}", CStr(TerminalNumber)).Replace("{Date}", TransactionDate).Replace("{Series}", TransactionSeries).Replace("{Number}", CStr(TransactionNumber))
-        End Function
-
         Public Sub SendSMS() Implements ITransactionSMS.SendSMS
             Using Con As DbConnection = Helper.GetConnection()
                 Con.Open()
                 Dim Cmd As DbCommand = Factory.CreateCommand(Con)
                 Cmd.CommandText = "INSERT INTO SMSOutbox (MessageText, StoreCode, TerminalNumber, TransactionDate, TransactionSeries, TransactionNumber) VALUES (@Text, @StoreCode, @TerminalNumber, @TransactionDate, @TransactionSeries, @TransactionNumber)"
-                Cmd.Parameters.Add(Factory.CreateParameter(Con, "Text", MessageText()))
+                Cmd.Parameters.Add(Factory.CreateParameter(Con, "Text", FormatText))
                 Cmd.Parameters.Add(Factory.CreateParameter(Con, "StoreCode", StoreCode))
                 Cmd.Parameters.Add(Factory.CreateParameter(Con, "TerminalNumber", TerminalNumber))
                 Cmd.Parameters.Add(Factory.CreateParameter(Con, "TransactionDate", TransactionDate))
