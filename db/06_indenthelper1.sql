@@ -7,18 +7,18 @@
 -- Masters.
 CREATE TABLE IF NOT EXISTS Manufacturers (ManufacturerCode INT PRIMARY KEY, ManufacturerName VARCHAR(50) NOT NULL);
 CREATE TABLE IF NOT EXISTS Suppliers (SupplierCode INT PRIMARY KEY, SupplierName VARCHAR(50) NOT NULL);
-CREATE TABLE IF NOT EXISTS Taxes (TaxCode INT PRIMARY KEY, Description VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS Taxes (TaxCode INT PRIMARY KEY, Description VARCHAR(50));
 ALTER TABLE Taxes ADD COLUMN IF NOT EXISTS LocalSalesTax DECIMAL(8,2), ADD COLUMN IF NOT EXISTS TaxonMRP DECIMAL(8,2);
 CREATE TABLE IF NOT EXISTS IndentProductGroup (IndentProductGroupCode INT PRIMARY KEY, IndentProductGroupName VARCHAR(50) NOT NULL);
 ALTER TABLE Products ADD COLUMN IF NOT EXISTS ManufacturerCode INT, ADD COLUMN IF NOT EXISTS PurchaseTaxCode INT,
-  ADD COLUMN IF NOT EXISTS SalesPrice DECIMAL(14,4), ADD COLUMN IF NOT EXISTS SalesUnit INT,
-  ADD COLUMN IF NOT EXISTS MinStock DECIMAL(14,3), ADD COLUMN IF NOT EXISTS MaxStock DECIMAL(14,3);
+  ADD COLUMN IF NOT EXISTS SalePrice DECIMAL(14,4), ADD COLUMN IF NOT EXISTS SaleUnit INT;
+-- A store's stock levels of a product (db/07 adds its other columns).
+CREATE TABLE IF NOT EXISTS Stock (StoreCode INT NOT NULL, ProductCode INT NOT NULL, PRIMARY KEY (StoreCode, ProductCode));
+ALTER TABLE Stock ADD COLUMN IF NOT EXISTS MinStock DECIMAL(14,3), ADD COLUMN IF NOT EXISTS MaxStock DECIMAL(14,3);
 -- A batch of a product at a store, with its stock there; garments carry their attributes on it.
 CREATE TABLE IF NOT EXISTS Batches (StoreCode INT NOT NULL, BatchID BIGINT NOT NULL, ProductCode INT NOT NULL, PRIMARY KEY (StoreCode, BatchID));
 ALTER TABLE Batches ADD COLUMN IF NOT EXISTS AlphaBatchID VARCHAR(30), ADD COLUMN IF NOT EXISTS BatchDescription VARCHAR(60),
-  ADD COLUMN IF NOT EXISTS Stock DECIMAL(14,3) NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Season VARCHAR(30),
-  ADD COLUMN IF NOT EXISTS Size VARCHAR(30), ADD COLUMN IF NOT EXISTS Color VARCHAR(30), ADD COLUMN IF NOT EXISTS Gender VARCHAR(30),
-  ADD COLUMN IF NOT EXISTS GarmentType VARCHAR(30), ADD COLUMN IF NOT EXISTS ToonLabel VARCHAR(30), ADD COLUMN IF NOT EXISTS AgeGroup VARCHAR(30);
+  ADD COLUMN IF NOT EXISTS Stock DECIMAL(14,3) NOT NULL DEFAULT 0;
 
 -- Indents: pending and processed tables keep the same columns in the same order (a move copies
 -- rows whole). A line may name the batch it asks for (garments).
@@ -92,7 +92,7 @@ BEGIN
   JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
   JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Manufacturers m ON m.ManufacturerCode = p.ManufacturerCode
   LEFT JOIN Units u ON u.UnitCode = p.UnitCode LEFT JOIN Taxes t ON t.TaxCode = p.PurchaseTaxCode
-  LEFT JOIN Batches b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
+  LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
   WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
@@ -106,7 +106,7 @@ BEGIN
   JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
   JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Manufacturers m ON m.ManufacturerCode = p.ManufacturerCode
   LEFT JOIN Units u ON u.UnitCode = p.UnitCode LEFT JOIN Taxes t ON t.TaxCode = p.PurchaseTaxCode
-  LEFT JOIN Batches b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
+  LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
   WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
@@ -116,7 +116,7 @@ BEGIN
   SELECT p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.IndentQuantity * d.MRP AS GrossAmount
   FROM PendingIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
   JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Batches b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
+  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
   WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
@@ -126,7 +126,7 @@ BEGIN
   SELECT p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.IndentQuantity * d.MRP AS GrossAmount
   FROM ProcessedIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
   JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Batches b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
+  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
   WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
@@ -138,7 +138,7 @@ BEGIN
          d.MRP, d.IndentQuantity * d.MRP AS Amount
   FROM PendingIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
   JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Batches b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
+  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
   WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
@@ -149,7 +149,7 @@ BEGIN
          d.MRP, d.IndentQuantity * d.MRP AS Amount
   FROM ProcessedIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
   JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Batches b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
+  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
   WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
@@ -168,9 +168,9 @@ END //
 -- of the product's purchase tax, 0 when it has none.
 CREATE PROCEDURE ssp_GetPendingPODetails(IN POSeries VARCHAR(10), IN PONumber INT, IN PODate DATE, IN SCode INT, IN RCode INT, IN POType TINYINT)
 BEGIN
-  SELECT d.ProductCode, p.ProductName, p.MinStock, p.MaxStock,
+  SELECT d.ProductCode, p.ProductName, st.MinStock, st.MaxStock,
          (SELECT IFNULL(SUM(b.Stock), 0) FROM Batches b WHERE b.StoreCode = h.StoreCode AND b.ProductCode = d.ProductCode) AS Stock,
-         p.MRP, p.PurchasePrice, p.PurchaseUnit, p.PurchaseTaxCode, p.SalesPrice, p.SalesUnit, d.Ordered,
+         p.MRP, p.PurchasePrice, p.PurchaseUnit, p.PurchaseTaxCode, p.SalePrice AS SalesPrice, p.SaleUnit AS SalesUnit, d.Ordered,
          d.Ordered * p.PurchaseUnit AS OrderedQty,
          (SELECT IFNULL(SUM(ps.Quantity), 0) FROM ProductSaleInformation ps WHERE ps.StoreCode = h.StoreCode AND ps.ProductCode = d.ProductCode
             AND ps.BillDate >= DATE_FORMAT(CURDATE() - INTERVAL 1 MONTH, '%Y-%m-01') AND ps.BillDate < DATE_FORMAT(CURDATE(), '%Y-%m-01')) AS PrevMonthSaleQty,
@@ -180,6 +180,7 @@ BEGIN
   FROM PendingPOHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
   JOIN PendingPODetails d ON d.StoreCode = h.StoreCode AND d.PODate = h.PODate AND d.TempPOSeries = h.TempPOSeries AND d.TempPONumber = h.TempPONumber
   JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Taxes t ON t.TaxCode = p.PurchaseTaxCode
+  LEFT JOIN Stock st ON st.StoreCode = h.StoreCode AND st.ProductCode = d.ProductCode
   WHERE h.StoreCode = SCode AND s.RegionCode = RCode AND h.PODate = PODate AND h.TempPOSeries = POSeries AND h.TempPONumber = PONumber
     AND h.POType = POType
   ORDER BY d.ProductCode;

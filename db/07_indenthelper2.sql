@@ -5,7 +5,8 @@ CREATE TABLE IF NOT EXISTS Manufacturers (ManufacturerCode INT PRIMARY KEY, Manu
 CREATE TABLE IF NOT EXISTS Brands (BrandCode INT PRIMARY KEY, BrandName VARCHAR(50) NOT NULL);
 -- A product's category (department), sub category (class) and sub category II (sub class) are all categories.
 CREATE TABLE IF NOT EXISTS Categories (CategoryCode INT PRIMARY KEY, CategoryName VARCHAR(50) NOT NULL);
-CREATE TABLE IF NOT EXISTS Suppliers (SupplierCode INT PRIMARY KEY, SupplierName VARCHAR(50) NOT NULL, CurrencyCode VARCHAR(5));
+CREATE TABLE IF NOT EXISTS Suppliers (SupplierCode INT PRIMARY KEY, SupplierName VARCHAR(50) NOT NULL);
+ALTER TABLE Suppliers ADD COLUMN IF NOT EXISTS CurrencyCode VARCHAR(5);
 CREATE TABLE IF NOT EXISTS IndentProductGroup (IndentProductGroupCode INT PRIMARY KEY, IndentProductGroupName VARCHAR(50) NOT NULL);
 CREATE TABLE IF NOT EXISTS Locations (LocationID INT PRIMARY KEY, Description VARCHAR(50) NOT NULL);
 -- AttributeType is Color, Size, AgeGroup, Gender, GarmentType, Season, Shape or ToonLabel.

@@ -12,9 +12,12 @@ Public Class IndentHelperPart1Tests
         Db.Exec("INSERT INTO Units VALUES (6001, 'H6 Pcs')")
         Db.Exec("INSERT INTO Manufacturers VALUES (6001, 'H6 Maker')")
         Db.Exec("INSERT INTO Taxes (TaxCode, Description, LocalSalesTax, TaxonMRP) VALUES (6001, 'H6 LST 5', 5, 0), (6002, 'H6 MRP 12.5', NULL, 12.5)")
-        Db.Exec("INSERT INTO Products (ProductCode, ProductName, AlternateProductCodes, EANCode, UnitCode, PurchaseUnit, MRP, PurchasePrice, VAT, ManufacturerCode, PurchaseTaxCode, SalesPrice, SalesUnit, MinStock, MaxStock) VALUES " &
-                "(6001, 'H6 Shirt', 'H6ALT1', 'H6EAN1', 6001, 2, 100, 40, 5, 6001, 6001, 90, 1, 3, 30), (6002, 'H6 Cap', 'H6ALT2', 'H6EAN2', 6001, 1, 150, 90, 12, NULL, 6002, 140, 1, 1, 10)")
-        Db.Exec("INSERT INTO Batches (StoreCode, BatchID, ProductCode, AlphaBatchID, BatchDescription, Stock, Season, Size, Color, Gender, GarmentType, ToonLabel, AgeGroup) VALUES " &
+        Db.Exec("INSERT INTO Products (ProductCode, ProductName, AlternateProductCodes, EANCode, UnitCode, PurchaseUnit, MRP, PurchasePrice, VAT, ManufacturerCode, PurchaseTaxCode, SalePrice, SaleUnit) VALUES " &
+                "(6001, 'H6 Shirt', 'H6ALT1', 'H6EAN1', 6001, 2, 100, 40, 5, 6001, 6001, 90, 1), (6002, 'H6 Cap', 'H6ALT2', 'H6EAN2', 6001, 1, 150, 90, 12, NULL, 6002, 140, 1)")
+        Db.Exec("INSERT INTO Stock (StoreCode, ProductCode, MinStock, MaxStock) VALUES (6002, 6001, 3, 30), (6002, 6002, 1, 10)")
+        Db.Exec("INSERT INTO ProductAttributes VALUES ('Season', 'Summer', 'Summer'), ('Size', 'M', 'M'), ('Color', 'Blue', 'Blue'), ('Gender', 'Men', 'Men'), " &
+                "('GarmentType', 'Shirt', 'Shirt'), ('ToonLabel', 'None', 'None'), ('AgeGroup', 'Adult', 'Adult')")
+        Db.Exec("INSERT INTO Batches (StoreCode, BatchID, ProductCode, AlphaBatchID, BatchDescription, Stock, SeasonCode, SizeCode, ColorCode, GenderCode, GarmentTypeCode, ToonLabelCode, AgeGroupCode) VALUES " &
                 "(6001, 600101, 6001, 'H6-A1', 'Blue M', 8, 'Summer', 'M', 'Blue', 'Men', 'Shirt', 'None', 'Adult'), (6002, 600101, 6001, 'H6-A1', 'Blue M', 4, NULL, NULL, NULL, NULL, NULL, NULL, NULL)")
         ' The indent copied on screen and in print: pending 6001 and processed 6002.
         AddIndent("Pending", 6002, 6001, Day, 6001)
@@ -119,7 +122,7 @@ Public Class IndentHelperPart1Tests
     <Fact>
     Public Sub PendingPOsWithVATOnPurchasePriceOrOnMRP()
         Dim PODate As New Date(2024, 4, 1)
-        Db.Exec("INSERT INTO Suppliers VALUES (6001, 'H6 Supplier')")
+        Db.Exec("INSERT INTO Suppliers (SupplierCode, SupplierName) VALUES (6001, 'H6 Supplier')")
         Db.Exec("INSERT INTO PendingPOHeader VALUES (6002, @p0, 'H6', 6001, 2, 6001, 'h6buyer')", PODate)
         Db.Exec("INSERT INTO PendingPODetails VALUES (6002, @p0, 'H6', 6001, 6001, 10), (6002, @p0, 'H6', 6001, 6002, 2)", PODate)
         Db.Exec("INSERT INTO ProductSaleInformation (StoreCode, BillDate, BillSeries, BillNumber, SNo, ProductCode, Quantity) VALUES (6002, @p0, 'H6P', 6001, 1, 6001, 3), (6002, @p1, 'H6P', 6002, 1, 6001, 7)",
