@@ -1,0 +1,121 @@
+-- Printed indent copy (ShowIndentCopy4Print), printed indent list (ShowRIndentList4Print) and the
+-- store details both print-outs head with.
+
+-- Stock in hand of a product at a store (the "Avl.Stk" column of the indent copy).
+CREATE TABLE StoreStock (StoreCode INT NOT NULL, ProductCode INT NOT NULL, StockInHand DECIMAL(14,3) NOT NULL DEFAULT 0,
+  PRIMARY KEY (StoreCode, ProductCode));
+
+DELIMITER //
+
+-- Text made safe for an XML attribute value.
+CREATE FUNCTION XmlAttr4Print(V VARCHAR(200)) RETURNS VARCHAR(1200) DETERMINISTIC
+  RETURN REPLACE(REPLACE(REPLACE(REPLACE(REPLACE(IFNULL(V, ''), '&', '&amp;'), '<', '&lt;'), '>', '&gt;'), '"', '&quot;'), '''', '&apos;')
+//
+
+-- One row, one column: <StoreDetails><Store …/></StoreDetails>, or a plain message for a store
+-- that is not there.
+CREATE PROCEDURE ssp_GetStoreDetails4PrintOut(IN SCode VARCHAR(20))
+BEGIN
+  IF EXISTS (SELECT 1 FROM Stores WHERE StoreCode = SCode) THEN
+    SELECT CONCAT('<StoreDetails><Store StoreName="', XmlAttr4Print(s.StoreName),
+        '" StoreAbbrevation="', XmlAttr4Print(s.StoreAbbrevation),
+        '" StoreBrandName="', XmlAttr4Print(b.StoreBrandName),
+        '" Address1="', XmlAttr4Print(s.Address1), '" Address2="', XmlAttr4Print(s.Address2),
+        '" Address3="', XmlAttr4Print(s.Address3), '" CityName="', XmlAttr4Print(s.CityName),
+        '" Pincode="', XmlAttr4Print(s.Pincode), '" RegionName="', XmlAttr4Print(r.RegionName),
+        '"/></StoreDetails>') AS StoreDetails
+    FROM Stores s
+    LEFT JOIN StoreBrands b ON b.StoreBrandCode = s.StoreBrandCode
+    LEFT JOIN Regions r ON r.RegionCode = s.RegionCode
+    WHERE s.StoreCode = SCode;
+  ELSE
+    SELECT CONCAT('Store ', IFNULL(SCode, ''), ' not found') AS StoreDetails;
+  END IF;
+END //
+
+-- Header of one indent (store SCode, date, series, number); RCode is the caller's region filter.
+CREATE PROCEDURE ssp_IndentCopyHeaderXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode VARCHAR(20))
+BEGIN
+  SELECT DATE_FORMAT(h.IndentDate, '%d/%m/%Y') AS IndentDate, NULL AS IndentTime, h.IndentSeries, h.IndentNumber,
+    IFNULL(s.StoreName, '') AS StoreName, IFNULL(w.StoreName, '') AS WarehouseName,
+    (SELECT SUM(d.IndentQuantity) FROM PendingIndentDetails d WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+       AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber) AS NetQuantity,
+    (SELECT ROUND(SUM(d.IndentQuantity * p.PurchasePrice), 2) FROM PendingIndentDetails d JOIN Products p ON p.ProductCode = d.ProductCode
+     WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries
+       AND d.IndentNumber = h.IndentNumber) AS TotalAmount,
+    h.UserName, NULL AS ApprovedBy, h.Remarks
+  FROM PendingIndentHeader h
+  LEFT JOIN Stores s ON s.StoreCode = h.StoreCode
+  LEFT JOIN Stores w ON w.StoreCode = h.WarehouseCode
+  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber;
+END //
+
+CREATE PROCEDURE ssp_IndentCopyProcessedHeaderXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode VARCHAR(20))
+BEGIN
+  SELECT DATE_FORMAT(h.IndentDate, '%d/%m/%Y') AS IndentDate, NULL AS IndentTime, h.IndentSeries, h.IndentNumber,
+    IFNULL(s.StoreName, '') AS StoreName, IFNULL(w.StoreName, '') AS WarehouseName,
+    (SELECT SUM(d.IndentQuantity) FROM ProcessedIndentDetails d WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+       AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber) AS NetQuantity,
+    (SELECT ROUND(SUM(d.IndentQuantity * p.PurchasePrice), 2) FROM ProcessedIndentDetails d JOIN Products p ON p.ProductCode = d.ProductCode
+     WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries
+       AND d.IndentNumber = h.IndentNumber) AS TotalAmount,
+    h.UserName, NULL AS ApprovedBy, h.Remarks
+  FROM ProcessedIndentHeader h
+  LEFT JOIN Stores s ON s.StoreCode = h.StoreCode
+  LEFT JOIN Stores w ON w.StoreCode = h.WarehouseCode
+  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber;
+END //
+
+-- Lines of one indent in SNo order, with the store's stock in hand.
+CREATE PROCEDURE ssp_IndentCopyDetailXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode VARCHAR(20))
+BEGIN
+  SELECT d.SNo AS Sno, d.ProductCode, p.ProductName, NULL AS ManufacturerName, d.IndentQuantity,
+    d.IndentQuantity - d.SentQuantity AS PendingQty, d.SentQuantity AS Sent, ROUND(d.MRP, 2) AS MRP,
+    ROUND(d.IndentQuantity * p.PurchasePrice, 2) AS Amount, IFNULL(u.UnitDescription, '') AS Unit, p.VAT, NULL AS Loc,
+    d.Remarks, ROUND(d.IndentQuantity * d.MRP, 2) AS MRPValue, IFNULL(k.StockInHand, 0) AS StockInHand, p.AlternateProductCodes
+  FROM PendingIndentDetails d
+  JOIN Products p ON p.ProductCode = d.ProductCode
+  LEFT JOIN Units u ON u.UnitCode = p.UnitCode
+  LEFT JOIN StoreStock k ON k.StoreCode = d.StoreCode AND k.ProductCode = d.ProductCode
+  WHERE d.StoreCode = SCode AND d.IndentDate = gDate AND d.IndentSeries = gSeries AND d.IndentNumber = gNumber
+  ORDER BY d.SNo;
+END //
+
+CREATE PROCEDURE ssp_IndentCopyProcessedDetailXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode VARCHAR(20))
+BEGIN
+  SELECT d.SNo AS Sno, d.ProductCode, p.ProductName, NULL AS ManufacturerName, d.IndentQuantity,
+    d.SentQuantity AS Sent, ROUND(d.MRP, 2) AS MRP,
+    ROUND(d.IndentQuantity * p.PurchasePrice, 2) AS Amount, IFNULL(u.UnitDescription, '') AS Unit, p.VAT, NULL AS Loc,
+    d.Remarks, ROUND(d.IndentQuantity * d.MRP, 2) AS MRPValue, IFNULL(k.StockInHand, 0) AS StockInHand, p.AlternateProductCodes
+  FROM ProcessedIndentDetails d
+  JOIN Products p ON p.ProductCode = d.ProductCode
+  LEFT JOIN Units u ON u.UnitCode = p.UnitCode
+  LEFT JOIN StoreStock k ON k.StoreCode = d.StoreCode AND k.ProductCode = d.ProductCode
+  WHERE d.StoreCode = SCode AND d.IndentDate = gDate AND d.IndentSeries = gSeries AND d.IndentNumber = gNumber
+  ORDER BY d.SNo;
+END //
+
+-- Per product, the quantity not yet sent in purchase units, of indents to warehouse WCode dated
+-- fDate to tDate: pending indents when Status is 0, pending and processed ones otherwise.
+CREATE PROCEDURE ssp_IndentList4ExtraReport(IN fDate DATE, IN tDate DATE, IN WCode INT, IN Status INT)
+BEGIN
+  SELECT p.ProductName, p.PurchaseUnit, ROUND(SUM(x.Qty) / p.PurchaseUnit, 3) AS PendingBulkQty
+  FROM (
+    SELECT d.ProductCode, d.IndentQuantity - d.SentQuantity AS Qty
+    FROM PendingIndentHeader h
+    JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+      AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
+    WHERE h.WarehouseCode = WCode AND h.IndentDate BETWEEN fDate AND tDate
+    UNION ALL
+    SELECT d.ProductCode, d.IndentQuantity - d.SentQuantity
+    FROM ProcessedIndentHeader h
+    JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+      AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
+    WHERE Status <> 0 AND h.WarehouseCode = WCode AND h.IndentDate BETWEEN fDate AND tDate
+  ) x
+  JOIN Products p ON p.ProductCode = x.ProductCode
+  GROUP BY p.ProductCode, p.ProductName, p.PurchaseUnit
+  ORDER BY p.ProductName;
+END //
+
+DELIMITER ;

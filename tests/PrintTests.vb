@@ -1,0 +1,152 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports System.Web.UI
+Imports DevExpress.XtraReports.UI
+Imports DevExpress.XtraReports.Web
+
+''' <summary>
+''' The printed indent copy and indent list pages through the web host, and the summary report
+''' shown by a ReportViewer.
+''' </summary>
+Public Class PrintTests
+    Shared Sub New()
+        Db.AddStore(4001, "P4 Warehouse", 41, 41, True)
+        Db.AddStore(4002, "P4 Store", 41, 41, False, 4001, 41)
+        Db.AddStore(4003, "P4 Unbranded", 41, 41, False, 4001)
+        Db.AddStore(4004, "P4 List Warehouse", 41, 41, True)
+        Db.Exec("INSERT INTO Units VALUES (4001, 'P4Unit')")
+        For I As Integer = 1 To 21
+            Db.Exec("INSERT INTO Products (ProductCode, ProductName, AlternateProductCodes, UnitCode, PurchaseUnit, VAT) VALUES (@p0, @p1, @p2, 4001, @p3, 5)",
+                    4000 + I, "P4 Product " & I, "P4A" & I, If(I <= 4, 2 ^ (I - 1), 1))
+        Next
+        Db.Exec("INSERT INTO StoreStock VALUES (4002, 4001, 7.5)")
+        AddIndent("Pending", 4002, 4001, 1, 2)
+        AddIndent("Processed", 4003, 4001, 2, 21)
+        AddIndent("Pending", 4999, 4001, 3, 1)
+        AddIndent("Pending", 4002, 4004, 4, 5)
+        AddIndent("Processed", 4003, 4004, 5, 6, 6)
+    End Sub
+
+    ''' <summary>An indent of series P4 dated 2030-04-10 with lines of 6 ordered, 2 sent, MRP 10.</summary>
+    Private Shared Sub AddIndent(ByVal Kind As String, ByVal Store As Integer, ByVal Warehouse As Integer, ByVal Number As Integer, ByVal Lines As Integer, Optional ByVal FirstLine As Integer = 1)
+        Db.Exec("INSERT INTO " & Kind & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode, IndentType, Remarks) VALUES (@p0, '2030-04-10', 'P4', @p1, @p2, 'Manual', 'p4 remark')", Store, Number, Warehouse)
+        For I As Integer = FirstLine To Lines
+            Db.Exec("INSERT INTO " & Kind & "IndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity, MRP, Remarks) VALUES (@p0, '2030-04-10', 'P4', @p1, @p2, @p3, 6, 2, 10, @p4)",
+                    Store, Number, I, 4000 + I, If(I = 1, "ok", ""))
+        Next
+    End Sub
+
+    Private Shared Function PrintCopy(ByVal Store As Integer, ByVal Number As Integer, ByVal Pending As Boolean) As String
+        Return New Browser().PostText("ShowIndentCopy4Print.aspx", New Dictionary(Of String, String) From {
+            {"IndentDate", "2030-04-10"}, {"IndentSeries", "P4"}, {"IndentNo", CStr(Number)}, {"SCode", CStr(Store)},
+            {"RCode", ""}, {"Status", If(Pending, "true", "false")}, {"Type", "Manual"}})
+    End Function
+
+    Private Shared Function PrintList(ByVal Type As String) As String
+        Return New Browser().PostText("ShowRIndentList4Print.aspx", New Dictionary(Of String, String) From {
+            {"FromDate", "2030-04-01"}, {"ToDate", "2030-04-30"}, {"WareHouse", "4004"}, {"Type", Type}})
+    End Function
+
+    ''' <summary>Each detail band's cell texts, joined with "|".</summary>
+    Private Shared Function DetailRows(ByVal Html As String) As List(Of String)
+        Return Html.Split(New String() {"<div class=""Detail"">"}, StringSplitOptions.None).Skip(1).
+            Select(Function(Band) String.Join("|", Regex.Matches(Band.Substring(0, Band.IndexOf("</table>")), "<td[^>]*>(.*?)</td>").
+                Cast(Of Match)().Select(Function(M) M.Groups(1).Value))).ToList()
+    End Function
+
+    <Fact>
+    Public Sub IndentCopyShowsPendingIndentPaddedTo20Lines()
+        Dim Html = PrintCopy(4002, 1, True)
+        Assert.Contains("<span>Brand 41<br />Addr 1,<br />city-600001</span>", Html)
+        Assert.Contains("<span>MANUAL</span>", Html)
+        Assert.Contains(">: P4/ S4002/ 1<", Html)
+        Assert.Contains(">: 10/04/2030<", Html)
+        Assert.Contains(">: P4 Store<", Html)
+        Assert.Contains(">: P4 Warehouse<", Html)
+        Assert.Contains("<span>: p4 remark</span>", Html)
+        Dim Rows = DetailRows(Html)
+        Assert.Equal(20, Rows.Count)
+        Assert.Equal("1|P4A1|P4 Product 1|P4Unit|5.00|7.500|6.000|4.000|2.000|10.00|60.00|ok", Rows(0))
+        Assert.Equal("2|P4A2|P4 Product 2|P4Unit|5.00|0.000|6.000|4.000|2.000|10.00|60.00|", Rows(1))
+        Assert.Equal("|||||||||||", Rows(19))
+    End Sub
+
+    <Fact>
+    Public Sub ProcessedIndentOfUnbrandedStoreShowsClientNameNoPendingQtyAndNoPadding()
+        Dim Html = PrintCopy(4003, 2, False)
+        Assert.Contains("<span>" & CStr(Db.Scalar("SELECT Information FROM Setup WHERE SetupID = 1")) & "<br />Addr 1,", Html)
+        Dim Rows = DetailRows(Html)
+        Assert.Equal(21, Rows.Count)
+        Assert.Equal("1|P4A1|P4 Product 1|P4Unit|5.00|0.000|6.000||2.000|10.00|60.00|ok", Rows(0))
+        Assert.Equal("21|P4A21|P4 Product 21|P4Unit|5.00|0.000|6.000||2.000|10.00|60.00|", Rows(20))
+    End Sub
+
+    <Fact>
+    Public Sub IndentOfUnknownStoreShowsTheProcedureText()
+        Dim Html = PrintCopy(4999, 3, True)
+        Assert.Contains("Store 4999 not found-ssp_GetStoreDetails4PrintOut", Html)
+        Assert.DoesNotContain("id=""rptViewer""", Html)
+    End Sub
+
+    <Fact>
+    Public Sub WithoutPostedFormBothPagesWriteResourceNotFound()
+        For Each Page In New String() {"ShowIndentCopy4Print.aspx", "ShowRIndentList4Print.aspx"}
+            Dim Html = New Browser().GetText(Page)
+            Assert.Contains("<I>The resource cannot be found.</I>", Html)
+            Assert.DoesNotContain("id=""rptViewer""", Html)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub IndentListDealsPendingProductsIntoTwoColumnsAndTotals()
+        Dim Html = PrintList("0")
+        Assert.Contains("<span>IndentList :</span> <span>Pending</span>", Html)
+        Assert.Contains("<span>From:</span> <span>01/04/2030</span> <span>To:</span> <span>30/04/2030</span> <span>Region:</span> <span>Region 41</span> <span>Store:</span> <span>P4 List Warehouse</span>", Html)
+        Assert.Equal({"P4 Product 1|1|4||P4 Product 2|2|2", "P4 Product 3|4|1||P4 Product 4|8|0.5", "P4 Product 5|1|4||||"}, DetailRows(Html))
+        Assert.Contains("<span>TotalPendingBulkQty :</span> <span>11.50</span>", Html)
+    End Sub
+
+    <Fact>
+    Public Sub IndentListOfAllTakesProcessedIndentsToo()
+        Dim Html = PrintList("1")
+        Assert.Contains("<span>IndentList :</span> <span>All</span>", Html)
+        Assert.Equal("P4 Product 5|1|4||P4 Product 6|1|4", DetailRows(Html)(2))
+        Assert.Contains("<span>TotalPendingBulkQty :</span> <span>15.50</span>", Html)
+    End Sub
+
+    ''' <summary>A control of the report by its designer name (the report's fields are Friend).</summary>
+    Private Shared Function Find(ByVal Report As XtraReport, ByVal Name As String) As XRControl
+        Dim All As New List(Of XRControl)(Report.Bands)
+        For I As Integer = 0 To Integer.MaxValue
+            If I >= All.Count Then Exit For
+            All.AddRange(All(I).Controls)
+            If TypeOf All(I) Is XRTable Then All.AddRange(CType(All(I), XRTable).Rows)
+            If TypeOf All(I) Is XRTableRow Then All.AddRange(CType(All(I), XRTableRow).Cells)
+        Next
+        Return All.First(Function(C) C.Name = Name)
+    End Function
+
+    <Fact>
+    Public Sub SummaryReportShowsItsLabelsAndOneLinePerBoundRow()
+        Dim DS As New DataSet
+        Dim T = DS.Tables.Add("Summary")
+        T.Columns.Add("ProductName")
+        T.Columns.Add("IndentQty")
+        T.Rows.Add("P4 Rice", "12")
+        T.Rows.Add("P4 Oil", "3")
+        Dim Report As New Fennoren.Web.eShopaidIndentPrintUtil.RIndentSummary()
+        Find(Report, "cellIndentList").Text = "Pending"
+        Find(Report, "cellStore").Text = "P4 Store"
+        Report.DataSource = DS
+        Find(Report, "cellProductName").DataBindings.Add("Text", DS, "Summary.ProductName")
+        Find(Report, "cellIndentQty").DataBindings.Add("Text", DS, "Summary.IndentQty")
+        Dim Writer As New StringWriter
+        Dim Viewer As New ReportViewer With {.Report = Report}
+        Viewer.RenderControl(New HtmlTextWriter(Writer))
+        Dim Html = Writer.ToString()
+        Assert.Contains("<span>IndentList</span> <span>Pending</span>", Html)
+        Assert.Contains("<span>Store:</span> <span>P4 Store</span>", Html)
+        Assert.Contains(">Indent<br />Qty<", Html)
+        Assert.Equal({"P4 Rice|||||12||||", "P4 Oil|||||3||||"}, DetailRows(Html))
+    End Sub
+End Class
