@@ -1,9 +1,6 @@
 -- Printed indent copy (ShowIndentCopy4Print), printed indent list (ShowRIndentList4Print) and the
--- store details both print-outs head with.
-
--- Stock in hand of a product at a store (the "Avl.Stk" column of the indent copy).
-CREATE TABLE StoreStock (StoreCode INT NOT NULL, ProductCode INT NOT NULL, StockInHand DECIMAL(14,3) NOT NULL DEFAULT 0,
-  PRIMARY KEY (StoreCode, ProductCode));
+-- store details both print-outs head with. The stock in hand is the store's row of Stock
+-- (db/06, db/07).
 
 DELIMITER //
 
@@ -72,11 +69,11 @@ BEGIN
   SELECT d.SNo AS Sno, d.ProductCode, p.ProductName, NULL AS ManufacturerName, d.IndentQuantity,
     d.IndentQuantity - d.SentQuantity AS PendingQty, d.SentQuantity AS Sent, ROUND(d.MRP, 2) AS MRP,
     ROUND(d.IndentQuantity * p.PurchasePrice, 2) AS Amount, IFNULL(u.UnitDescription, '') AS Unit, p.VAT, NULL AS Loc,
-    d.Remarks, ROUND(d.IndentQuantity * d.MRP, 2) AS MRPValue, IFNULL(k.StockInHand, 0) AS StockInHand, p.AlternateProductCodes
+    d.Remarks, ROUND(d.IndentQuantity * d.MRP, 2) AS MRPValue, IFNULL(k.Stock, 0) AS StockInHand, p.AlternateProductCodes
   FROM PendingIndentDetails d
   JOIN Products p ON p.ProductCode = d.ProductCode
   LEFT JOIN Units u ON u.UnitCode = p.UnitCode
-  LEFT JOIN StoreStock k ON k.StoreCode = d.StoreCode AND k.ProductCode = d.ProductCode
+  LEFT JOIN Stock k ON k.StoreCode = d.StoreCode AND k.ProductCode = d.ProductCode
   WHERE d.StoreCode = SCode AND d.IndentDate = gDate AND d.IndentSeries = gSeries AND d.IndentNumber = gNumber
   ORDER BY d.SNo;
 END //
@@ -86,11 +83,11 @@ BEGIN
   SELECT d.SNo AS Sno, d.ProductCode, p.ProductName, NULL AS ManufacturerName, d.IndentQuantity,
     d.SentQuantity AS Sent, ROUND(d.MRP, 2) AS MRP,
     ROUND(d.IndentQuantity * p.PurchasePrice, 2) AS Amount, IFNULL(u.UnitDescription, '') AS Unit, p.VAT, NULL AS Loc,
-    d.Remarks, ROUND(d.IndentQuantity * d.MRP, 2) AS MRPValue, IFNULL(k.StockInHand, 0) AS StockInHand, p.AlternateProductCodes
+    d.Remarks, ROUND(d.IndentQuantity * d.MRP, 2) AS MRPValue, IFNULL(k.Stock, 0) AS StockInHand, p.AlternateProductCodes
   FROM ProcessedIndentDetails d
   JOIN Products p ON p.ProductCode = d.ProductCode
   LEFT JOIN Units u ON u.UnitCode = p.UnitCode
-  LEFT JOIN StoreStock k ON k.StoreCode = d.StoreCode AND k.ProductCode = d.ProductCode
+  LEFT JOIN Stock k ON k.StoreCode = d.StoreCode AND k.ProductCode = d.ProductCode
   WHERE d.StoreCode = SCode AND d.IndentDate = gDate AND d.IndentSeries = gSeries AND d.IndentNumber = gNumber
   ORDER BY d.SNo;
 END //

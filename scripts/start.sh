@@ -49,5 +49,5 @@ http {
 }
 CONF
 nginx -c "$RUN/nginx.conf"
-for i in $(seq 1 60); do curl -s -o /dev/null "http://127.0.0.1:$PORT/IndentList.aspx" && break; sleep 1; done
+for i in $(seq 1 90); do curl -sf -o /dev/null "http://127.0.0.1:$PORT/IndentList.aspx" && break; sleep 1; done
 echo "Started: http://127.0.0.1:$PORT/IndentList.aspx?User=<name>   (stop: scripts/stop.sh)"

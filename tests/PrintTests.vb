@@ -19,7 +19,7 @@ Public Class PrintTests
             Db.Exec("INSERT INTO Products (ProductCode, ProductName, AlternateProductCodes, UnitCode, PurchaseUnit, VAT) VALUES (@p0, @p1, @p2, 4001, @p3, 5)",
                     4000 + I, "P4 Product " & I, "P4A" & I, If(I <= 4, 2 ^ (I - 1), 1))
         Next
-        Db.Exec("INSERT INTO StoreStock VALUES (4002, 4001, 7.5)")
+        Db.Exec("INSERT INTO Stock (StoreCode, ProductCode, Stock) VALUES (4002, 4001, 7.5)")
         AddIndent("Pending", 4002, 4001, 1, 2)
         AddIndent("Processed", 4003, 4001, 2, 21)
         AddIndent("Pending", 4999, 4001, 3, 1)
