@@ -1,0 +1,161 @@
+Imports System.Net.Http
+Imports System.Text.RegularExpressions
+
+''' <summary>ShowIndentList.aspx (grid, export, saved layout) and DownloadCSV.aspx through the web host.</summary>
+Public Class IndentListGridTests
+    Shared Sub New()
+        Db.AddStore(3000, "G3 Warehouse", 3000, 3000, True)
+        Db.AddStore(3001, "G3 Store", 3000, 3000, False, 3000)
+        Db.AddStore(3002, "G3 Other", 3000, 3000, False, 3000)
+        Db.AddStore(3003, "G3 Far", 3000, 3000, False, 0)
+        Db.AddUser("g3user", 3001)
+        Db.Exec("INSERT INTO WebSettings VALUES ('GridTitleAlignment', 3001, '0')")
+        Db.Exec("INSERT INTO Products (ProductCode, ProductName, EANCode, MRP) VALUES (3001, 'G3 Rice, 5kg', '3000000000011', 450), (3002, 'G3 Oil', '3000000000028', 180)")
+        AddIndent("Processed", 3001, "2026-03-05", "2026-03-06", 9, 3001, 3, 3, 450)
+        AddIndent("Pending", 3001, "2026-03-10", "2026-03-20", 1, 3001, 10, 4, 450)
+        Db.Exec("INSERT INTO PendingIndentDetails VALUES (3001, '2026-03-10', 'G3', 1, 2, 3002, 5, 0, 180, '')")
+        AddIndent("Pending", 3002, "2026-03-11", "2026-04-05", 2, 3002, 7.5, 2, 180)
+        AddIndent("Pending", 3003, "2026-04-02", "2026-04-06", 3, 3002, 1, 0, 180)
+    End Sub
+
+    Private Shared Sub AddIndent(ByVal Kind As String, ByVal Store As Integer, ByVal IndentDate As String, ByVal Delivery As String, ByVal Number As Integer, ByVal Product As Integer, ByVal Qty As Decimal, ByVal Sent As Decimal, ByVal MRP As Decimal)
+        Db.Exec("INSERT INTO " & Kind & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode, DeliveryDate) VALUES (@p0, @p1, 'G3', @p2, 3000, @p3)", Store, IndentDate, Number, Delivery)
+        Db.Exec("INSERT INTO " & Kind & "IndentDetails VALUES (@p0, @p1, 'G3', @p2, 1, @p3, @p4, @p5, @p6, '')", Store, IndentDate, Number, Product, Qty, Sent, MRP)
+    End Sub
+
+    ''' <summary>The filter screen's fields: zone and region 3000, all stores unless one is given.</summary>
+    Private Shared Function Form(Optional ByVal FromDate As String = "2026-03-01", Optional ByVal ToDate As String = "2026-03-31", Optional ByVal Status As String = "0", Optional ByVal DateType As String = "1", Optional ByVal StoreCode As String = "") As Dictionary(Of String, String)
+        Return New Dictionary(Of String, String) From {{"fromDate", FromDate}, {"toDate", ToDate}, {"StoreCode", StoreCode}, {"AllStores", CStr(StoreCode = "").ToLower()},
+            {"regionCode", "3000"}, {"AllRegion", "false"}, {"ZoneCode", "3000"}, {"ZoneName", "Zone 3000"}, {"AllZones", "false"}, {"Status", Status}, {"Type", "All"},
+            {"UserName", "g3user"}, {"LoggedUser", "3001"}, {"DateType", DateType}, {"AllTypes", "true"}, {"AllClusters", "true"}, {"AllBrands", "true"}}
+    End Function
+
+    Private Shared Function Show(ByVal B As Browser) As String
+        Return B.PostText("ShowIndentList.aspx", Form())
+    End Function
+
+    Private Shared Function Text(ByVal Response As HttpResponseMessage) As String
+        Return Response.Content.ReadAsStringAsync().Result
+    End Function
+
+    ''' <summary>The grid's rows (title, header, data, totals) as cell texts.</summary>
+    Private Shared Function Rows(ByVal Html As String) As List(Of String())
+        Dim Grid As String = Regex.Match(Html, "<table[^>]*id=""IndentList"".*?</table>", RegexOptions.Singleline).Value
+        Return Regex.Matches(Grid, "<tr>(.*?)</tr>", RegexOptions.Singleline).Cast(Of Match)().Select(Function(R) Regex.Matches(R.Groups(1).Value, "<t[dh][^>]*>(.*?)</t[dh]>", RegexOptions.Singleline).Cast(Of Match)().Select(Function(C) Regex.Replace(C.Groups(1).Value, "<a[^>]*>|</a>", "")).ToArray()).ToList()
+    End Function
+
+    Private Shared Function Csv(ByVal Fields As Dictionary(Of String, String)) As String
+        Dim B As New Browser
+        B.Get("IndentList.aspx?User=g3user")
+        Return B.PostText("DownloadCSV.aspx", Fields)
+    End Function
+
+    <Fact>
+    Public Sub ShowListsLinesWithTitleFormatsAndTotals()
+        Dim Html = Show(New Browser())
+        Assert.Contains("<td align=""left"" colspan=""15"">Shopaid Retail<br/>IndentList Report<br/>Region : Region 3000&nbsp;&nbsp;&nbsp;Store : ALL<br/>From 01/03/2026 To 31/03/2026</td>", Html)
+        Dim Grid = Rows(Html)
+        Assert.Equal(7, Grid.Count)
+        Assert.Equal("IndentDate,DeliveryDate,IndentSeries,IndentNumber,IndentType,StoreName,ProductCode,ProductName,EANCode,IndentQuantity,SentQuantity,ToBeSent,MRP,NetStkValueRequsted,NetStkValueSent", String.Join(",", Grid(1)))
+        Assert.Equal("10/03/2026,20/03/2026,G3,1,Manual,G3 Store,3001,G3 Rice, 5kg,3000000000011,10.000,4.000,6.000,450.00,4500.00,1800.00", String.Join(",", Grid(3)))
+        Assert.Equal(",,,,,,,,,25.500,9.000,16.500,,8100.00,3510.00", String.Join(",", Grid(6)))
+        Assert.Contains("<td style=""white-space:nowrap;"">", Html)
+    End Sub
+
+    <Theory>
+    <InlineData("PDF", "btnOpen", "application/pdf", "inline; filename=IndentList.pdf")>
+    <InlineData("XLS", "btnSave", "application/vnd.ms-excel", "attachment; filename=IndentList.xls")>
+    <InlineData("RTF", "btnOpen", "application/rtf", "inline; filename=IndentList.rtf")>
+    Public Sub ExportWritesTheGridAsText(ByVal Format As String, ByVal Button As String, ByVal ContentType As String, ByVal Disposition As String)
+        Dim B As New Browser
+        Dim Response = B.PostBack("ShowIndentList.aspx", Show(B), Button, New Dictionary(Of String, String) From {{"listExportFormat", Format}})
+        Assert.Equal(ContentType, Response.Content.Headers.ContentType.MediaType)
+        Assert.Equal(Disposition, String.Join(";", Response.Content.Headers.GetValues("Content-Disposition")))
+        Dim Lines = Text(Response).Split({ControlChars.CrLf, ControlChars.Lf}, StringSplitOptions.None)
+        Assert.Equal({"Shopaid Retail", "IndentList Report", "Region : Region 3000   Store : ALL", "From 01/03/2026 To 31/03/2026"}, Lines.Take(4).ToArray())
+        Assert.StartsWith("IndentDate  DeliveryDate  IndentSeries", Lines(4))
+        Assert.Matches("^10/03/2026 +20/03/2026 +G3 +1 +Manual +G3 Store +3001 +G3 Rice, 5kg +3000000000011 +10\.000 +4\.000 +6\.000 +450\.00 +4500\.00 +1800\.00$", Lines(6))
+        Assert.Matches("^ +25\.500 +9\.000 +16\.500 +8100\.00 +3510\.00$", Lines(9))
+        Assert.Equal("", Lines(10))
+    End Sub
+
+    <Fact>
+    Public Sub LayoutIsSavedAppliedOnNextShowAndCleared()
+        Const Saved As String = "SELECT Settings FROM ReportSettings WHERE ReportName = 'Indent.IndentList' AND UserName = 'g3user'"
+        Dim Sort As New Dictionary(Of String, String) From {{"__EVENTTARGET", "IndentList"}, {"__EVENTARGUMENT", "ProductName"}}
+        Dim B As New Browser
+        Dim Sorted = Text(B.PostBack("ShowIndentList.aspx", Show(B), Nothing, Sort))
+        Assert.Equal("G3 Oil", Rows(Sorted)(2)(7))
+        Assert.Equal("25.500", Rows(Sorted)(6)(9))
+        B.PostBack("ShowIndentList.aspx", Sorted, "btnSaveSettings")
+        Assert.Equal("Sort=ProductName ASC", Db.Scalar(Saved))
+
+        Dim Again = Show(New Browser())
+        Assert.Equal("G3 Oil", Rows(Again)(2)(7))
+        Dim Descending = Text(B.PostBack("ShowIndentList.aspx", Again, Nothing, Sort))
+        B.PostBack("ShowIndentList.aspx", Descending, "btnSaveSettings")
+        Assert.Equal("Sort=ProductName DESC", Db.Scalar(Saved))
+        Assert.Equal(1L, Db.Scalar("SELECT COUNT(*) FROM ReportSettings WHERE UserName = 'g3user'"))
+
+        Dim Cleared = Text(B.PostBack("ShowIndentList.aspx", Descending, "btnClear"))
+        Assert.Null(Db.Scalar(Saved))
+        Assert.Equal({"05/03/2026", "10/03/2026", "10/03/2026", "11/03/2026"}, Rows(Cleared).Skip(2).Take(4).Select(Function(R) R(0)).ToArray())
+    End Sub
+
+    <Theory>
+    <InlineData("1", "05/03/2026,06/03/2026,G3,9|10/03/2026,20/03/2026,G3,1|10/03/2026,20/03/2026,G3,1|11/03/2026,05/04/2026,G3,2")>
+    <InlineData("2", "05/03/2026,06/03/2026,G3,9|10/03/2026,20/03/2026,G3,1|10/03/2026,20/03/2026,G3,1")>
+    Public Sub CsvListsLinesByIndentOrDeliveryDate(ByVal DateType As String, ByVal Indents As String)
+        Dim Lines = Csv(Form(DateType:=DateType)).Split({ControlChars.CrLf}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal("IndentDate,DeliveryDate,IndentSeries,IndentNumber,IndentType,StoreName,ProductCode,ProductName,EANCode,IndentQuantity,SentQuantity,ToBeSent,MRP,NetStkValueRequsted,NetStkValueSent,", Lines(0))
+        Assert.Equal(Indents, String.Join("|", Lines.Skip(1).Select(Function(L) String.Join(",", L.Split(","c).Take(4)))))
+        Assert.Equal("10/03/2026,20/03/2026,G3,1,Manual,G3 Store,3001,G3 Rice; 5kg,=""3000000000011"",10.000,4.000,6.000,450.0000,4500.0000,1800.0000,", Lines(2))
+    End Sub
+
+    <Fact>
+    Public Sub CsvWritesPlainEANCodeWhenOptionIsOff()
+        Db.Exec("UPDATE Options SET ParamValue = '0' WHERE ParamKey = 'LoadEANCode4CSV' AND StoreCode = 0")
+        Try
+            Assert.Contains(",G3 Rice; 5kg,3000000000011,10.000,", Csv(Form()))
+        Finally
+            Db.Exec("UPDATE Options SET ParamValue = '1' WHERE ParamKey = 'LoadEANCode4CSV' AND StoreCode = 0")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PendingStatusLeavesOutProcessedLines()
+        Dim Text = Csv(Form(Status:="1"))
+        Assert.Contains("10/03/2026,20/03/2026,G3,1,", Text)
+        Assert.DoesNotContain("05/03/2026", Text)
+    End Sub
+
+    <Fact>
+    Public Sub WarehouseListsOnlyTheStoresItServes()
+        Dim Text = Csv(Form("2026-04-01", "2026-04-30", DateType:="2", StoreCode:="3000"))
+        Assert.Contains(",G3 Other,", Text)
+        Assert.DoesNotContain("G3 Far", Text)
+    End Sub
+
+    <Fact>
+    Public Sub EmptyRangeWritesNoRecords()
+        Dim Html = New Browser().PostText("ShowIndentList.aspx", Form("2025-03-01", "2025-03-31"))
+        Assert.StartsWith("No Records Found", Html)
+        Assert.DoesNotContain("id=""IndentList""", Html)
+        Assert.Equal("No records found", Csv(Form("2025-03-01", "2025-03-31")))
+    End Sub
+
+    <Fact>
+    Public Sub WithoutPostedFormTheResourceIsNotFound()
+        Dim Html = New Browser().GetText("ShowIndentList.aspx")
+        Assert.Contains("<I>The resource cannot be found.</I></h2>", Html)
+        Assert.DoesNotContain("id=""IndentList""", Html)
+    End Sub
+
+    <Fact>
+    Public Sub ErrorShowsInHdnMsg()
+        Dim Html = New Browser().PostText("ShowIndentList.aspx", Form(StoreCode:="3999"))
+        ' Browser.InputValue stops at the first ">", which the message holds.
+        Assert.Contains("Store not found", Regex.Match(Html, "id=""hdnMsg""[^>]*value=""([^""]*)""").Groups(1).Value)
+        Assert.DoesNotContain("id=""IndentList""", Html)
+    End Sub
+End Class
