@@ -5,7 +5,7 @@
 <head><title>Indent List</title></head>
 <body>
 <form id="form1" runat="server">
-<dx:ASPxRoundPanel ID="ASPxRoundPanel2" runat="server" />
+<dx:ASPxRoundPanel ID="ASPxRoundPanel2" runat="server">
 <dx:PanelContent ID="PanelContent1" runat="server">
 Export to <dx:ASPxComboBox ID="listExportFormat" runat="server">
 <asp:ListItem>PDF</asp:ListItem><asp:ListItem>XLS</asp:ListItem><asp:ListItem>RTF</asp:ListItem>
@@ -16,6 +16,7 @@ Export to <dx:ASPxComboBox ID="listExportFormat" runat="server">
 <dx:ASPxButton ID="btnClear" runat="server" Text="Clear settings" />
 <dx:ASPxButton ID="button1" runat="server" Text="Close" OnClientClick="window.close(); return false;" />
 </dx:PanelContent>
+</dx:ASPxRoundPanel>
 <dx:ASPxGridView ID="IndentList" runat="server" />
 <dx:ASPxGridViewExporter ID="ASPxGridViewExporter1" runat="server" GridViewID="IndentList" />
 <input type="hidden" id="hdnMsg" runat="server" />

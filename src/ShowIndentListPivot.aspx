@@ -8,7 +8,7 @@
 <form id="form1" runat="server">
 <dxpg:ASPxPivotGridExporter ID="ASPxPivotGridExporter1" runat="server" ASPxPivotGridID="pivotGrid" />
 <span id="lblErrorMsg" runat="server" style="color:red"></span>
-<dx:ASPxRoundPanel ID="Rdnpl" runat="server"><Controls>
+<dx:ASPxRoundPanel ID="Rdnpl" runat="server">
   <dx:PanelContent ID="PanelContent1" runat="server">
     Export to <dx:ASPxComboBox ID="ddlExportFormat" runat="server">
       <asp:ListItem>PDF</asp:ListItem><asp:ListItem>XLS</asp:ListItem><asp:ListItem>MHT</asp:ListItem>
@@ -19,7 +19,7 @@
     <dx:ASPxButton ID="btnSaveSettings" runat="server" Text="Save settings" />
     <dx:ASPxButton ID="btnClear" runat="server" Text="Clear settings" />
   </dx:PanelContent>
-</Controls></dx:ASPxRoundPanel>
+</dx:ASPxRoundPanel>
 <dxpg:ASPxPivotGrid ID="pivotGrid" runat="server" />
 </form>
 </body>

@@ -19,6 +19,7 @@ Namespace DevExpress.Web
         Inherits DropDownList
     End Class
 
+    <ParseChildren(False), PersistChildren(True)>
     Public Class ASPxRoundPanel
         Inherits WebControl
         Public Sub New()

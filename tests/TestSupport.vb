@@ -7,6 +7,9 @@ Imports System.Web.Hosting
 Imports System.Web.SessionState
 Imports Fennoren.Web.Help
 
+' Mono sometimes fails to load MySqlConnector when test classes start it in parallel.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The database and web host that scripts/test.sh starts (scripts/start.sh): SHOPAID_CONNECTION
 ''' and BASE_URL name them. Each test makes its own rows with codes of its own.
