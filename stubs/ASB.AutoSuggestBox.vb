@@ -1,5 +1,6 @@
-' Stand-in for the ASB AutoSuggestBox control, which is not available: a plain text box with a
-' hidden selected value, both posted back and kept across postbacks. It makes no suggestions.
+' Stand-in for the ASB AutoSuggestBox control, which is not available: a plain text box for the
+' text and a small one for the selected value (a code), both posted back and kept across
+' postbacks. It makes no suggestions.
 Imports System.Collections.Specialized
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
@@ -35,7 +36,7 @@ Namespace ASB
 
         Protected Overrides Sub Render(ByVal writer As HtmlTextWriter)
             writer.Write("<input type=""text"" id=""" & ClientID & """ name=""" & UniqueID & """ value=""" & HttpUtility.HtmlAttributeEncode(Text) & """" & If(Enabled, "", " disabled=""disabled""") & " />")
-            writer.Write("<input type=""hidden"" id=""" & ClientID & "_Value"" name=""" & UniqueID & "$Value"" value=""" & HttpUtility.HtmlAttributeEncode(SelectedValue) & """ />")
+            writer.Write("<input type=""text"" size=""6"" title=""code"" id=""" & ClientID & "_Value"" name=""" & UniqueID & "$Value"" value=""" & HttpUtility.HtmlAttributeEncode(SelectedValue) & """" & If(Enabled, "", " disabled=""disabled""") & " />")
         End Sub
 
         ''' <summary>A disabled box posts no text; then the kept values stay.</summary>
