@@ -263,9 +263,13 @@ Namespace DevExpress.Web.ASPxPivotGrid
             End Get
         End Property
 
-        Private Shared Sub Write(ByVal Stream As Stream, ByVal Text As String, ByVal TextEncoding As Encoding)
+        Private Sub Write(ByVal Stream As Stream, ByVal Text As String, ByVal TextEncoding As Encoding)
             Dim Bytes = TextEncoding.GetBytes(Text)
             Stream.Write(Bytes, 0, Bytes.Length)
+            ' Mono at times lets the page render on after the caller's Response.End (the response
+            ' is unbuffered there); the page then renders nothing, and the export stays the whole
+            ' response.
+            AddHandler Page.PreRenderComplete, Sub(sender, e) Page.SetRenderMethodDelegate(Sub(Writer, Container) Exit Sub)
         End Sub
 
         Public Sub ExportToPdf(ByVal Stream As Stream)

@@ -156,19 +156,17 @@ Public Class PivotTests
                 Dim R = B.PostBack(Page, Html, Button, New Dictionary(Of String, String) From {{"ddlExportFormat", Formats(I)}})
                 Assert.Equal(Types(I), R.Content.Headers.ContentType.MediaType)
                 Assert.Equal(If(Button = "btnOpen", "inline", "attachment") & "; filename=PivotTable." & Extensions(I), String.Join(",", R.Content.Headers.GetValues("Content-Disposition")))
-                ' Mono now and then loses the abort of Response.End in the first requests after start;
-                ' the page then follows the file, so only the file at the start of the body is checked.
                 Dim Body = R.Content.ReadAsStringAsync().Result
                 If Formats(I) = "MHT" OrElse Formats(I) = "HTML" Then
                     Assert.StartsWith("<html><head><meta charset=""utf-8""><title>" & Title & "</title></head><body><table id=""pivotGrid""", Body)
                     Assert.Contains("<td>" & Quantity & "</td>", Body)
-                    Assert.Contains("</tr></table></body></html>", Body)
+                    Assert.EndsWith("</tr></table></body></html>", Body)
                 Else
+                    Assert.DoesNotContain("<", Body)
                     Body = Body.Substring(0, Body.IndexOf(vbCrLf & "Grand Total"))
                     Assert.StartsWith(vbTab & vbTab & vbTab & vbTab & "v5 Store A" & vbTab, Body)
                     Assert.Contains(vbCrLf & "5001" & vbTab & "v5 Rice" & vbTab & "4" & vbTab & "v5 Kg" & vbTab, Body)
                     Assert.Contains(vbTab & Quantity & vbTab, Body)
-                    Assert.DoesNotContain("<", Body)
                 End If
             Next
         Next
