@@ -42,6 +42,17 @@ CREATE TABLE PendingIndentDetails (
   PRIMARY KEY (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo));
 CREATE TABLE ProcessedIndentHeader LIKE PendingIndentHeader;
 CREATE TABLE ProcessedIndentDetails LIKE PendingIndentDetails;
+-- Every indent line with its header, pending (IsPending 1) and processed (IsPending 0).
+CREATE VIEW IndentLines AS
+  SELECT 1 AS IsPending, h.StoreCode, h.IndentDate, h.DeliveryDate, h.IndentSeries, h.IndentNumber, h.WarehouseCode, h.IndentType,
+    h.TransID, d.SNo, d.ProductCode, d.IndentQuantity, d.SentQuantity, d.MRP
+  FROM PendingIndentHeader h JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+    AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
+  UNION ALL
+  SELECT 0, h.StoreCode, h.IndentDate, h.DeliveryDate, h.IndentSeries, h.IndentNumber, h.WarehouseCode, h.IndentType,
+    h.TransID, d.SNo, d.ProductCode, d.IndentQuantity, d.SentQuantity, d.MRP
+  FROM ProcessedIndentHeader h JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+    AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber;
 
 INSERT INTO WebSettings (OptionKey, StoreCode, OptionValue) VALUES
   ('Precision', 0, '2'), ('Precision4Quantity', 0, '3'), ('Precision4Cost', 0, '2'),

@@ -13,22 +13,12 @@ BEGIN
     x.IndentQuantity, x.SentQuantity, x.IndentQuantity - x.SentQuantity AS ToBeSent, x.MRP,
     CAST(x.IndentQuantity * x.MRP AS DECIMAL(18,4)) AS NetStkValueRequsted,
     CAST(x.SentQuantity * x.MRP AS DECIMAL(18,4)) AS NetStkValueSent
-  FROM (
-    SELECT h.StoreCode, h.IndentDate, h.DeliveryDate, h.IndentSeries, h.IndentNumber, h.IndentType, h.TransID,
-      d.SNo, d.ProductCode, d.IndentQuantity, d.SentQuantity, d.MRP
-    FROM PendingIndentHeader h JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-      AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-    UNION ALL
-    SELECT h.StoreCode, h.IndentDate, h.DeliveryDate, h.IndentSeries, h.IndentNumber, h.IndentType, h.TransID,
-      d.SNo, d.ProductCode, d.IndentQuantity, d.SentQuantity, d.MRP
-    FROM ProcessedIndentHeader h JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-      AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-    WHERE IFNULL(Status, '') <> '1'
-  ) x
+  FROM IndentLines x
   JOIN Stores s ON s.StoreCode = x.StoreCode
   JOIN Regions r ON r.RegionCode = s.RegionCode
   JOIN Products p ON p.ProductCode = x.ProductCode
   WHERE IF(ByDeliveryDate = 1, x.DeliveryDate, x.IndentDate) BETWEEN fDate AND tDate
+    AND (x.IsPending = 1 OR IFNULL(Status, '') <> '1')
     AND (SCode IS NULL OR x.StoreCode = SCode)
     AND (RCode IS NULL OR s.RegionCode = RCode)
     AND (WCode IS NULL OR s.WarehouseCode = WCode)

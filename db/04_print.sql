@@ -96,21 +96,10 @@ END //
 -- fDate to tDate: pending indents when Status is 0, pending and processed ones otherwise.
 CREATE PROCEDURE ssp_IndentList4ExtraReport(IN fDate DATE, IN tDate DATE, IN WCode INT, IN Status INT)
 BEGIN
-  SELECT p.ProductName, p.PurchaseUnit, ROUND(SUM(x.Qty) / p.PurchaseUnit, 3) AS PendingBulkQty
-  FROM (
-    SELECT d.ProductCode, d.IndentQuantity - d.SentQuantity AS Qty
-    FROM PendingIndentHeader h
-    JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-      AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-    WHERE h.WarehouseCode = WCode AND h.IndentDate BETWEEN fDate AND tDate
-    UNION ALL
-    SELECT d.ProductCode, d.IndentQuantity - d.SentQuantity
-    FROM ProcessedIndentHeader h
-    JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-      AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-    WHERE Status <> 0 AND h.WarehouseCode = WCode AND h.IndentDate BETWEEN fDate AND tDate
-  ) x
+  SELECT p.ProductName, p.PurchaseUnit, ROUND(SUM(x.IndentQuantity - x.SentQuantity) / p.PurchaseUnit, 3) AS PendingBulkQty
+  FROM IndentLines x
   JOIN Products p ON p.ProductCode = x.ProductCode
+  WHERE x.WarehouseCode = WCode AND x.IndentDate BETWEEN fDate AND tDate AND (x.IsPending = 1 OR Status <> 0)
   GROUP BY p.ProductCode, p.ProductName, p.PurchaseUnit
   ORDER BY p.ProductName;
 END //

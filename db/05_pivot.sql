@@ -20,18 +20,11 @@ BEGIN
     SUM(i.IndentQuantity - i.SentQuantity) AS PendingQty, p.ProductCode, p.ProductName,
     SUM(i.IndentQuantity - i.SentQuantity) / p.PurchaseUnit AS PendingBulkQty, p.PurchaseUnit,
     u.UnitDescription, s.StoreName
-  FROM (SELECT h.StoreCode, d.ProductCode, d.IndentQuantity, d.SentQuantity
-        FROM PendingIndentHeader h JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-          AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-        WHERE h.WarehouseCode = WCode AND h.IndentDate BETWEEN fDate AND tDate
-        UNION ALL
-        SELECT h.StoreCode, d.ProductCode, d.IndentQuantity, d.SentQuantity
-        FROM ProcessedIndentHeader h JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-          AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-        WHERE Status <> 0 AND h.WarehouseCode = WCode AND h.IndentDate BETWEEN fDate AND tDate) i
+  FROM IndentLines i
   JOIN Products p ON p.ProductCode = i.ProductCode
   LEFT JOIN Units u ON u.UnitCode = p.UnitCode
   JOIN Stores s ON s.StoreCode = i.StoreCode
+  WHERE i.WarehouseCode = WCode AND i.IndentDate BETWEEN fDate AND tDate AND (i.IsPending = 1 OR Status <> 0)
   GROUP BY p.ProductCode, p.ProductName, p.PurchaseUnit, u.UnitDescription, s.StoreCode, s.StoreName
   ORDER BY p.ProductCode, s.StoreName;
 END //
