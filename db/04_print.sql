@@ -1,6 +1,6 @@
 -- Printed indent copy (ShowIndentCopy4Print), printed indent list (ShowRIndentList4Print) and the
 -- store details both print-outs head with. The stock in hand is the store's row of Stock
--- (db/06, db/07).
+-- (db/06, db/07); IndentHeaders and IndentDetails are made in db/06.
 
 DELIMITER //
 
@@ -30,67 +30,53 @@ BEGIN
   END IF;
 END //
 
--- Header of one indent (store SCode, date, series, number); RCode is the caller's region filter.
-CREATE PROCEDURE ssp_IndentCopyHeaderXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode VARCHAR(20))
+-- Header of one pending (Pending 1) or processed (0) indent of store SCode in region RCode (date,
+-- series, number).
+CREATE PROCEDURE IndentCopyHeader4Print(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
-  SELECT DATE_FORMAT(h.IndentDate, '%d/%m/%Y') AS IndentDate, NULL AS IndentTime, h.IndentSeries, h.IndentNumber,
-    IFNULL(s.StoreName, '') AS StoreName, IFNULL(w.StoreName, '') AS WarehouseName,
-    (SELECT SUM(d.IndentQuantity) FROM PendingIndentDetails d WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-       AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber) AS NetQuantity,
-    (SELECT ROUND(SUM(d.IndentQuantity * p.PurchasePrice), 2) FROM PendingIndentDetails d JOIN Products p ON p.ProductCode = d.ProductCode
-     WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries
+  SELECT DATE_FORMAT(h.IndentDate, '%d/%m/%Y') AS IndentDate, CAST(h.IndentTime AS CHAR) AS IndentTime, h.IndentSeries, h.IndentNumber,
+    s.StoreName, IFNULL(w.StoreName, '') AS WarehouseName,
+    (SELECT SUM(d.IndentQuantity) FROM IndentDetails d WHERE d.IsPending = h.IsPending AND d.StoreCode = h.StoreCode
+       AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber) AS NetQuantity,
+    (SELECT ROUND(SUM(d.IndentQuantity * p.PurchasePrice), 2) FROM IndentDetails d JOIN Products p ON p.ProductCode = d.ProductCode
+     WHERE d.IsPending = h.IsPending AND d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries
        AND d.IndentNumber = h.IndentNumber) AS TotalAmount,
     h.UserName, NULL AS ApprovedBy, h.Remarks
-  FROM PendingIndentHeader h
-  LEFT JOIN Stores s ON s.StoreCode = h.StoreCode
+  FROM IndentHeaders h
+  JOIN Stores s ON s.StoreCode = h.StoreCode
   LEFT JOIN Stores w ON w.StoreCode = h.WarehouseCode
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber;
+  WHERE h.IsPending = Pending AND h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber
+    AND s.RegionCode = RCode;
 END //
 
-CREATE PROCEDURE ssp_IndentCopyProcessedHeaderXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode VARCHAR(20))
-BEGIN
-  SELECT DATE_FORMAT(h.IndentDate, '%d/%m/%Y') AS IndentDate, NULL AS IndentTime, h.IndentSeries, h.IndentNumber,
-    IFNULL(s.StoreName, '') AS StoreName, IFNULL(w.StoreName, '') AS WarehouseName,
-    (SELECT SUM(d.IndentQuantity) FROM ProcessedIndentDetails d WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-       AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber) AS NetQuantity,
-    (SELECT ROUND(SUM(d.IndentQuantity * p.PurchasePrice), 2) FROM ProcessedIndentDetails d JOIN Products p ON p.ProductCode = d.ProductCode
-     WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries
-       AND d.IndentNumber = h.IndentNumber) AS TotalAmount,
-    h.UserName, NULL AS ApprovedBy, h.Remarks
-  FROM ProcessedIndentHeader h
-  LEFT JOIN Stores s ON s.StoreCode = h.StoreCode
-  LEFT JOIN Stores w ON w.StoreCode = h.WarehouseCode
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber;
-END //
+CREATE PROCEDURE ssp_IndentCopyHeaderXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+  CALL IndentCopyHeader4Print(1, gDate, gSeries, gNumber, SCode, RCode) //
 
--- Lines of one indent in SNo order, with the store's stock in hand.
-CREATE PROCEDURE ssp_IndentCopyDetailXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode VARCHAR(20))
+CREATE PROCEDURE ssp_IndentCopyProcessedHeaderXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+  CALL IndentCopyHeader4Print(0, gDate, gSeries, gNumber, SCode, RCode) //
+
+-- Lines of that indent in SNo order, with the store's stock in hand.
+CREATE PROCEDURE IndentCopyDetail4Print(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
   SELECT d.SNo AS Sno, d.ProductCode, p.ProductName, NULL AS ManufacturerName, d.IndentQuantity,
     d.IndentQuantity - d.SentQuantity AS PendingQty, d.SentQuantity AS Sent, ROUND(d.MRP, 2) AS MRP,
     ROUND(d.IndentQuantity * p.PurchasePrice, 2) AS Amount, IFNULL(u.UnitDescription, '') AS Unit, p.VAT, NULL AS Loc,
     d.Remarks, ROUND(d.IndentQuantity * d.MRP, 2) AS MRPValue, IFNULL(k.Stock, 0) AS StockInHand, p.AlternateProductCodes
-  FROM PendingIndentDetails d
+  FROM IndentDetails d
+  JOIN Stores s ON s.StoreCode = d.StoreCode
   JOIN Products p ON p.ProductCode = d.ProductCode
   LEFT JOIN Units u ON u.UnitCode = p.UnitCode
   LEFT JOIN Stock k ON k.StoreCode = d.StoreCode AND k.ProductCode = d.ProductCode
-  WHERE d.StoreCode = SCode AND d.IndentDate = gDate AND d.IndentSeries = gSeries AND d.IndentNumber = gNumber
+  WHERE d.IsPending = Pending AND d.StoreCode = SCode AND d.IndentDate = gDate AND d.IndentSeries = gSeries AND d.IndentNumber = gNumber
+    AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
 
-CREATE PROCEDURE ssp_IndentCopyProcessedDetailXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode VARCHAR(20))
-BEGIN
-  SELECT d.SNo AS Sno, d.ProductCode, p.ProductName, NULL AS ManufacturerName, d.IndentQuantity,
-    d.SentQuantity AS Sent, ROUND(d.MRP, 2) AS MRP,
-    ROUND(d.IndentQuantity * p.PurchasePrice, 2) AS Amount, IFNULL(u.UnitDescription, '') AS Unit, p.VAT, NULL AS Loc,
-    d.Remarks, ROUND(d.IndentQuantity * d.MRP, 2) AS MRPValue, IFNULL(k.Stock, 0) AS StockInHand, p.AlternateProductCodes
-  FROM ProcessedIndentDetails d
-  JOIN Products p ON p.ProductCode = d.ProductCode
-  LEFT JOIN Units u ON u.UnitCode = p.UnitCode
-  LEFT JOIN Stock k ON k.StoreCode = d.StoreCode AND k.ProductCode = d.ProductCode
-  WHERE d.StoreCode = SCode AND d.IndentDate = gDate AND d.IndentSeries = gSeries AND d.IndentNumber = gNumber
-  ORDER BY d.SNo;
-END //
+CREATE PROCEDURE ssp_IndentCopyDetailXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+  CALL IndentCopyDetail4Print(1, gDate, gSeries, gNumber, SCode, RCode) //
+
+CREATE PROCEDURE ssp_IndentCopyProcessedDetailXML(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+  CALL IndentCopyDetail4Print(0, gDate, gSeries, gNumber, SCode, RCode) //
 
 -- Per product, the quantity not yet sent in purchase units, of indents to warehouse WCode dated
 -- fDate to tDate: pending indents when Status is 0, pending and processed ones otherwise.

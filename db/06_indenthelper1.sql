@@ -28,6 +28,9 @@ ALTER TABLE ProcessedIndentHeader ADD COLUMN IF NOT EXISTS IndentTime TIME, ADD 
   ADD COLUMN IF NOT EXISTS PickNoteID INT, ADD COLUMN IF NOT EXISTS POStatus VARCHAR(20);
 ALTER TABLE PendingIndentDetails ADD COLUMN IF NOT EXISTS BatchID BIGINT;
 ALTER TABLE ProcessedIndentDetails ADD COLUMN IF NOT EXISTS BatchID BIGINT;
+-- Every indent header and line, pending (IsPending 1) and processed (IsPending 0).
+CREATE VIEW IndentHeaders AS SELECT 1 AS IsPending, h.* FROM PendingIndentHeader h UNION ALL SELECT 0, h.* FROM ProcessedIndentHeader h;
+CREATE VIEW IndentDetails AS SELECT 1 AS IsPending, d.* FROM PendingIndentDetails d UNION ALL SELECT 0, d.* FROM ProcessedIndentDetails d;
 -- The point-of-sale request an indent was made from.
 CREATE TABLE IF NOT EXISTS pos_requesttransmap (
   RequestID INT AUTO_INCREMENT PRIMARY KEY, StoreCode INT NOT NULL, IndentDate DATE NOT NULL, IndentSeries VARCHAR(10) NOT NULL, IndentNumber INT NOT NULL);
@@ -60,99 +63,86 @@ CREATE TABLE IF NOT EXISTS InterimData (
 
 DELIMITER //
 
--- 1. Indent copy on screen: one indent of store SCode in region RCode.
-CREATE PROCEDURE ssp_IndentCopyHeader(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+-- 1. Indent copy on screen: one pending (Pending 1) or processed (0) indent of store SCode in
+-- region RCode; each ssp_ pair names the two kinds.
+CREATE PROCEDURE IndentCopyHeader(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
   SELECT h.IndentDate, h.IndentSeries, h.IndentNumber, s.StoreName, w.StoreName AS WarehouseName,
-         (SELECT SUM(d.IndentQuantity) FROM PendingIndentDetails d WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-            AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber) AS NetQuantity,
+         (SELECT SUM(d.IndentQuantity) FROM IndentDetails d WHERE d.IsPending = h.IsPending AND d.StoreCode = h.StoreCode
+            AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber) AS NetQuantity,
          s.RegionCode, h.StoreCode, h.IndentType, h.Remarks
-  FROM PendingIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode LEFT JOIN Stores w ON w.StoreCode = h.WarehouseCode
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode;
+  FROM IndentHeaders h JOIN Stores s ON s.StoreCode = h.StoreCode LEFT JOIN Stores w ON w.StoreCode = h.WarehouseCode
+  WHERE h.IsPending = Pending AND h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber
+    AND s.RegionCode = RCode;
 END //
 
+CREATE PROCEDURE ssp_IndentCopyHeader(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+  CALL IndentCopyHeader(1, gDate, gSeries, gNumber, SCode, RCode) //
+
 CREATE PROCEDURE ssp_IndentCopyProcessedHeader(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-BEGIN
-  SELECT h.IndentDate, h.IndentSeries, h.IndentNumber, s.StoreName, w.StoreName AS WarehouseName,
-         (SELECT SUM(d.IndentQuantity) FROM ProcessedIndentDetails d WHERE d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-            AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber) AS NetQuantity,
-         s.RegionCode, h.StoreCode, h.IndentType, h.Remarks
-  FROM ProcessedIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode LEFT JOIN Stores w ON w.StoreCode = h.WarehouseCode
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode;
-END //
+  CALL IndentCopyHeader(0, gDate, gSeries, gNumber, SCode, RCode) //
 
 -- The lines: product, maker, unit and tax; the line's batch (at the warehouse) gives the batch
 -- id and the garment attributes. GrossAmount is quantity times the line's MRP.
-CREATE PROCEDURE ssp_IndentCopyDetail(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+CREATE PROCEDURE IndentCopyDetail(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
   SELECT p.ProductName, m.ManufacturerName, d.IndentQuantity, d.IndentQuantity * d.MRP AS GrossAmount, d.Remarks,
          p.AlternateProductCodes AS AltProdCode, p.EANCode, b.AlphaBatchID AS AlphaBatchId, b.Season, b.Size, b.Color, b.Gender,
          b.GarmentType, b.ToonLabel, b.AgeGroup, u.UnitDescription, d.MRP, p.VAT, t.Description AS TaxDesc
-  FROM PendingIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
-  JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
+  FROM IndentHeaders h JOIN Stores s ON s.StoreCode = h.StoreCode
+  JOIN IndentDetails d ON d.IsPending = h.IsPending AND d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+    AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
   JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Manufacturers m ON m.ManufacturerCode = p.ManufacturerCode
   LEFT JOIN Units u ON u.UnitCode = p.UnitCode LEFT JOIN Taxes t ON t.TaxCode = p.PurchaseTaxCode
   LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
+  WHERE h.IsPending = Pending AND h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber
+    AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
 
+CREATE PROCEDURE ssp_IndentCopyDetail(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+  CALL IndentCopyDetail(1, gDate, gSeries, gNumber, SCode, RCode) //
+
 CREATE PROCEDURE ssp_IndentCopyProcessedDetail(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+  CALL IndentCopyDetail(0, gDate, gSeries, gNumber, SCode, RCode) //
+
+CREATE PROCEDURE IndentCopyDetail4Garments(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
-  SELECT p.ProductName, m.ManufacturerName, d.IndentQuantity, d.IndentQuantity * d.MRP AS GrossAmount, d.Remarks,
-         p.AlternateProductCodes AS AltProdCode, p.EANCode, b.AlphaBatchID AS AlphaBatchId, b.Season, b.Size, b.Color, b.Gender,
-         b.GarmentType, b.ToonLabel, b.AgeGroup, u.UnitDescription, d.MRP, p.VAT, t.Description AS TaxDesc
-  FROM ProcessedIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
-  JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Manufacturers m ON m.ManufacturerCode = p.ManufacturerCode
-  LEFT JOIN Units u ON u.UnitCode = p.UnitCode LEFT JOIN Taxes t ON t.TaxCode = p.PurchaseTaxCode
-  LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
+  SELECT p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.IndentQuantity * d.MRP AS GrossAmount
+  FROM IndentHeaders h JOIN Stores s ON s.StoreCode = h.StoreCode
+  JOIN IndentDetails d ON d.IsPending = h.IsPending AND d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+    AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
+  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
+  WHERE h.IsPending = Pending AND h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber
+    AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
 
 CREATE PROCEDURE ssp_IndentCopyDetail4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-BEGIN
-  SELECT p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.IndentQuantity * d.MRP AS GrossAmount
-  FROM PendingIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
-  JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
-  ORDER BY d.SNo;
-END //
+  CALL IndentCopyDetail4Garments(1, gDate, gSeries, gNumber, SCode, RCode) //
 
 CREATE PROCEDURE ssp_IndentCopyProcessedDetail4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-BEGIN
-  SELECT p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.IndentQuantity * d.MRP AS GrossAmount
-  FROM ProcessedIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
-  JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
-  ORDER BY d.SNo;
-END //
+  CALL IndentCopyDetail4Garments(0, gDate, gSeries, gNumber, SCode, RCode) //
 
 -- 2. Indent copy for print, garments.
-CREATE PROCEDURE ssp_IndentCopyDetailXML4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+CREATE PROCEDURE IndentCopyDetailXML4Garments(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
   SELECT d.ProductCode, p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.SentQuantity AS Sent,
          d.MRP, d.IndentQuantity * d.MRP AS Amount
-  FROM PendingIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
-  JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
+  FROM IndentHeaders h JOIN Stores s ON s.StoreCode = h.StoreCode
+  JOIN IndentDetails d ON d.IsPending = h.IsPending AND d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
+    AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
   JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
+  WHERE h.IsPending = Pending AND h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber
+    AND s.RegionCode = RCode
   ORDER BY d.SNo;
 END //
 
+CREATE PROCEDURE ssp_IndentCopyDetailXML4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+  CALL IndentCopyDetailXML4Garments(1, gDate, gSeries, gNumber, SCode, RCode) //
+
 CREATE PROCEDURE ssp_IndentCopyProcessedDetailXML4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-BEGIN
-  SELECT d.ProductCode, p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.SentQuantity AS Sent,
-         d.MRP, d.IndentQuantity * d.MRP AS Amount
-  FROM ProcessedIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
-  JOIN ProcessedIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
-  WHERE h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber AND s.RegionCode = RCode
-  ORDER BY d.SNo;
-END //
+  CALL IndentCopyDetailXML4Garments(0, gDate, gSeries, gNumber, SCode, RCode) //
 
 -- 3. Pending POs of store SCode in region RCode.
 CREATE PROCEDURE ssp_GetPendingPOHeader(IN RCode INT, IN SCode INT)
@@ -163,20 +153,20 @@ BEGIN
   ORDER BY h.PODate, h.TempPOSeries, h.TempPONumber;
 END //
 
--- The lines of one pending PO with the store's stock (its batches) and its sales of this and the
+-- The lines of one pending PO with the store's stock and its sales of this and the
 -- last calendar month. Value is Ordered times the purchase price; the taxes are the percentages
--- of the product's purchase tax, 0 when it has none.
+-- of the product's purchase tax, NULL when it has none.
 CREATE PROCEDURE ssp_GetPendingPODetails(IN POSeries VARCHAR(10), IN PONumber INT, IN PODate DATE, IN SCode INT, IN RCode INT, IN POType TINYINT)
 BEGIN
   SELECT d.ProductCode, p.ProductName, st.MinStock, st.MaxStock,
-         (SELECT IFNULL(SUM(b.Stock), 0) FROM Batches b WHERE b.StoreCode = h.StoreCode AND b.ProductCode = d.ProductCode) AS Stock,
+         IFNULL(st.Stock, 0) AS Stock,
          p.MRP, p.PurchasePrice, p.PurchaseUnit, p.PurchaseTaxCode, p.SalePrice AS SalesPrice, p.SaleUnit AS SalesUnit, d.Ordered,
          d.Ordered * p.PurchaseUnit AS OrderedQty,
          (SELECT IFNULL(SUM(ps.Quantity), 0) FROM ProductSaleInformation ps WHERE ps.StoreCode = h.StoreCode AND ps.ProductCode = d.ProductCode
             AND ps.BillDate >= DATE_FORMAT(CURDATE() - INTERVAL 1 MONTH, '%Y-%m-01') AND ps.BillDate < DATE_FORMAT(CURDATE(), '%Y-%m-01')) AS PrevMonthSaleQty,
          (SELECT IFNULL(SUM(ps.Quantity), 0) FROM ProductSaleInformation ps WHERE ps.StoreCode = h.StoreCode AND ps.ProductCode = d.ProductCode
             AND ps.BillDate >= DATE_FORMAT(CURDATE(), '%Y-%m-01') AND ps.BillDate <= CURDATE()) AS CurMonthSaleQty,
-         d.Ordered * p.PurchasePrice AS Value, IFNULL(t.LocalSalesTax, 0) AS LocalSalesTax, IFNULL(t.TaxonMRP, 0) AS TaxOnMRP
+         d.Ordered * p.PurchasePrice AS Value, t.LocalSalesTax, t.TaxonMRP AS TaxOnMRP
   FROM PendingPOHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
   JOIN PendingPODetails d ON d.StoreCode = h.StoreCode AND d.PODate = h.PODate AND d.TempPOSeries = h.TempPOSeries AND d.TempPONumber = h.TempPONumber
   JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Taxes t ON t.TaxCode = p.PurchaseTaxCode
@@ -209,11 +199,12 @@ CREATE PROCEDURE ssp_LoadIndentProducts(IN StoreCode INT, IN IndentSeries VARCHA
 BEGIN
   SELECT d.SNo, d.ProductCode, p.ProductName, p.AlternateProductCodes, u.UnitDescription, d.IndentQuantity, d.SentQuantity,
          d.IndentQuantity - d.SentQuantity AS PendingQuantity, d.MRP,
-         (SELECT IFNULL(SUM(b.Stock), 0) FROM Batches b WHERE b.StoreCode = h.WarehouseCode AND b.ProductCode = d.ProductCode) AS WHStock,
+         IFNULL(w.Stock, 0) AS WHStock,
          d.Remarks
   FROM PendingIndentHeader h
   JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
   JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN Units u ON u.UnitCode = p.UnitCode
+  LEFT JOIN Stock w ON w.StoreCode = h.WarehouseCode AND w.ProductCode = d.ProductCode
   WHERE h.StoreCode = StoreCode AND h.IndentDate = IndentDate AND h.IndentSeries = IndentSeries AND h.IndentNumber = IndentNumber
     AND h.WarehouseCode = WarehouseCode
     AND (ListType <> 'Pending' OR d.SentQuantity < d.IndentQuantity)
@@ -283,43 +274,34 @@ END //
 
 -- 8. Unsupplied products: lines of pending manual (MI) or auto (AI) indents to warehouse Wcode
 -- dated fDate to tDate that are not fully sent; the update clears what is left of them.
-CREATE PROCEDURE ssp_ClearUnsuppliedProductsMI(IN fDate DATE, IN tDate DATE, IN Wcode INT)
+CREATE PROCEDURE ClearUnsuppliedProducts(IN TransID INT, IN fDate DATE, IN tDate DATE, IN Wcode INT)
 BEGIN
   SELECT h.StoreCode, s.StoreName, h.IndentDate, h.IndentSeries, h.IndentNumber, d.SNo, d.ProductCode, p.ProductName,
          d.IndentQuantity, d.SentQuantity, d.IndentQuantity - d.SentQuantity AS UnsuppliedQuantity
   FROM PendingIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
   JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
   JOIN Products p ON p.ProductCode = d.ProductCode
-  WHERE h.WarehouseCode = Wcode AND h.TransID = 29 AND h.IndentDate BETWEEN fDate AND tDate AND d.SentQuantity < d.IndentQuantity
+  WHERE h.WarehouseCode = Wcode AND h.TransID = TransID AND h.IndentDate BETWEEN fDate AND tDate AND d.SentQuantity < d.IndentQuantity
   ORDER BY h.IndentDate, h.StoreCode, h.IndentSeries, h.IndentNumber, d.SNo;
 END //
+
+CREATE PROCEDURE ClearUnsuppliedProductsUpdate(IN TransID INT, IN fDate DATE, IN tDate DATE, IN Wcode INT)
+  UPDATE PendingIndentDetails d JOIN PendingIndentHeader h ON h.StoreCode = d.StoreCode AND h.IndentDate = d.IndentDate
+    AND h.IndentSeries = d.IndentSeries AND h.IndentNumber = d.IndentNumber
+  SET d.IndentQuantity = d.SentQuantity
+  WHERE h.WarehouseCode = Wcode AND h.TransID = TransID AND h.IndentDate BETWEEN fDate AND tDate AND d.SentQuantity < d.IndentQuantity //
+
+CREATE PROCEDURE ssp_ClearUnsuppliedProductsMI(IN fDate DATE, IN tDate DATE, IN Wcode INT)
+  CALL ClearUnsuppliedProducts(29, fDate, tDate, Wcode) //
 
 CREATE PROCEDURE ssp_ClearUnsuppliedProductsAI(IN fDate DATE, IN tDate DATE, IN Wcode INT)
-BEGIN
-  SELECT h.StoreCode, s.StoreName, h.IndentDate, h.IndentSeries, h.IndentNumber, d.SNo, d.ProductCode, p.ProductName,
-         d.IndentQuantity, d.SentQuantity, d.IndentQuantity - d.SentQuantity AS UnsuppliedQuantity
-  FROM PendingIndentHeader h JOIN Stores s ON s.StoreCode = h.StoreCode
-  JOIN PendingIndentDetails d ON d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode
-  WHERE h.WarehouseCode = Wcode AND h.TransID = 35 AND h.IndentDate BETWEEN fDate AND tDate AND d.SentQuantity < d.IndentQuantity
-  ORDER BY h.IndentDate, h.StoreCode, h.IndentSeries, h.IndentNumber, d.SNo;
-END //
+  CALL ClearUnsuppliedProducts(35, fDate, tDate, Wcode) //
 
 CREATE PROCEDURE ssp_ClearUnsuppliedProductsUpdateMI(IN fDate DATE, IN tDate DATE, IN Wcode INT)
-BEGIN
-  UPDATE PendingIndentDetails d JOIN PendingIndentHeader h ON h.StoreCode = d.StoreCode AND h.IndentDate = d.IndentDate
-    AND h.IndentSeries = d.IndentSeries AND h.IndentNumber = d.IndentNumber
-  SET d.IndentQuantity = d.SentQuantity
-  WHERE h.WarehouseCode = Wcode AND h.TransID = 29 AND h.IndentDate BETWEEN fDate AND tDate AND d.SentQuantity < d.IndentQuantity;
-END //
+  CALL ClearUnsuppliedProductsUpdate(29, fDate, tDate, Wcode) //
 
 CREATE PROCEDURE ssp_ClearUnsuppliedProductsUpdateAI(IN fDate DATE, IN tDate DATE, IN Wcode INT)
-BEGIN
-  UPDATE PendingIndentDetails d JOIN PendingIndentHeader h ON h.StoreCode = d.StoreCode AND h.IndentDate = d.IndentDate
-    AND h.IndentSeries = d.IndentSeries AND h.IndentNumber = d.IndentNumber
-  SET d.IndentQuantity = d.SentQuantity
-  WHERE h.WarehouseCode = Wcode AND h.TransID = 35 AND h.IndentDate BETWEEN fDate AND tDate AND d.SentQuantity < d.IndentQuantity;
-END //
+  CALL ClearUnsuppliedProductsUpdate(35, fDate, tDate, Wcode) //
 
 -- 10. The drafts of one user at one till terminal of a store.
 CREATE PROCEDURE ssp_GetInterimDataInfo(IN StoreCode INT, IN TermNumber INT, IN UserName VARCHAR(30))

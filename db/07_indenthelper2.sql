@@ -28,9 +28,10 @@ ALTER TABLE Stock ADD COLUMN IF NOT EXISTS Stock DECIMAL(14,3), ADD COLUMN IF NO
   ADD COLUMN IF NOT EXISTS CurMonthQty DECIMAL(14,3), ADD COLUMN IF NOT EXISTS PrevMonthQty DECIMAL(14,3);
 -- A batch of a product received at a store, with its prices, stock and garment attributes.
 CREATE TABLE IF NOT EXISTS Batches (StoreCode INT NOT NULL, BatchID BIGINT NOT NULL, ProductCode INT NOT NULL, PRIMARY KEY (StoreCode, BatchID));
-ALTER TABLE Batches ADD COLUMN IF NOT EXISTS AlphaBatchID VARCHAR(30), ADD COLUMN IF NOT EXISTS BatchCode VARCHAR(30), ADD COLUMN IF NOT EXISTS BatchDescription VARCHAR(100),
+-- (db/06 makes its alpha batch ID, description and stock.)
+ALTER TABLE Batches ADD COLUMN IF NOT EXISTS BatchCode VARCHAR(30),
   ADD COLUMN IF NOT EXISTS PurchasePrice DECIMAL(14,4), ADD COLUMN IF NOT EXISTS SalePrice DECIMAL(14,4), ADD COLUMN IF NOT EXISTS MRP DECIMAL(14,4),
-  ADD COLUMN IF NOT EXISTS ItemCost DECIMAL(14,4), ADD COLUMN IF NOT EXISTS Stock DECIMAL(14,3), ADD COLUMN IF NOT EXISTS ExpiryDate DATE,
+  ADD COLUMN IF NOT EXISTS ItemCost DECIMAL(14,4), ADD COLUMN IF NOT EXISTS ExpiryDate DATE,
   ADD COLUMN IF NOT EXISTS LastReceiveDate DATE, ADD COLUMN IF NOT EXISTS LocationID INT, ADD COLUMN IF NOT EXISTS SupplierCode INT,
   ADD COLUMN IF NOT EXISTS InvoiceNo VARCHAR(30), ADD COLUMN IF NOT EXISTS ColorCode VARCHAR(10), ADD COLUMN IF NOT EXISTS SizeCode VARCHAR(10),
   ADD COLUMN IF NOT EXISTS AgeGroupCode VARCHAR(10), ADD COLUMN IF NOT EXISTS GenderCode VARCHAR(10), ADD COLUMN IF NOT EXISTS GarmentTypeCode VARCHAR(10),
@@ -89,31 +90,23 @@ LEFT JOIN ProductAttributes tl ON tl.AttributeType = 'ToonLabel' AND tl.Attribut
 DELIMITER //
 
 -- Auto indent: the store's products whose stock is below their minimum, grouped under the name of
--- their manufacturer, brand, category or supplier. Ordered fills the stock up to its maximum less
--- what pending indents still wait for; Value is Ordered at the purchase price.
-CREATE PROCEDURE ssp_GetProducts4AutoIndentMfrwise(IN SCode INT)
-SELECT m.ManufacturerName AS Name, sp.*, sp.SalePrice AS SalesPrice, sp.SaleUnit AS SalesUnit, sp.MaxStock - sp.Stock - sp.OrderedQty AS Ordered,
-  (sp.MaxStock - sp.Stock - sp.OrderedQty) * sp.PurchasePrice AS Value, sp.CurMonthQty AS CurMonthSaleQty, sp.PrevMonthQty AS PrevMonthSaleQty
-FROM StoreProducts sp JOIN Manufacturers m ON m.ManufacturerCode = sp.ManufacturerCode
-WHERE sp.StoreCode = SCode AND sp.Stock < sp.MinStock ORDER BY Name, sp.ProductName//
+-- their manufacturer, brand, category or supplier (GroupBy). Ordered fills the stock up to its
+-- maximum less what pending indents still wait for; Value is Ordered at the purchase price.
+CREATE PROCEDURE GetProducts4AutoIndent(IN GroupBy VARCHAR(20), IN SCode INT)
+SELECT COALESCE(m.ManufacturerName, b.BrandName, c.CategoryName, su.SupplierName) AS Name, sp.*, sp.SalePrice AS SalesPrice,
+  sp.SaleUnit AS SalesUnit, sp.MaxStock - sp.Stock - sp.OrderedQty AS Ordered, (sp.MaxStock - sp.Stock - sp.OrderedQty) * sp.PurchasePrice AS Value,
+  sp.CurMonthQty AS CurMonthSaleQty, sp.PrevMonthQty AS PrevMonthSaleQty
+FROM StoreProducts sp
+LEFT JOIN Manufacturers m ON GroupBy = 'Manufacturer' AND m.ManufacturerCode = sp.ManufacturerCode
+LEFT JOIN Brands b ON GroupBy = 'Brand' AND b.BrandCode = sp.BrandCode
+LEFT JOIN Categories c ON GroupBy = 'Category' AND c.CategoryCode = sp.CategoryCode
+LEFT JOIN Suppliers su ON GroupBy = 'Supplier' AND su.SupplierCode = sp.SupplierCode
+WHERE sp.StoreCode = SCode AND sp.Stock < sp.MinStock HAVING Name IS NOT NULL ORDER BY Name, sp.ProductName//
 
-CREATE PROCEDURE ssp_GetProducts4AutoIndentBrandwise(IN SCode INT)
-SELECT b.BrandName AS Name, sp.*, sp.SalePrice AS SalesPrice, sp.SaleUnit AS SalesUnit, sp.MaxStock - sp.Stock - sp.OrderedQty AS Ordered,
-  (sp.MaxStock - sp.Stock - sp.OrderedQty) * sp.PurchasePrice AS Value, sp.CurMonthQty AS CurMonthSaleQty, sp.PrevMonthQty AS PrevMonthSaleQty
-FROM StoreProducts sp JOIN Brands b ON b.BrandCode = sp.BrandCode
-WHERE sp.StoreCode = SCode AND sp.Stock < sp.MinStock ORDER BY Name, sp.ProductName//
-
-CREATE PROCEDURE ssp_GetProducts4AutoIndentCategorywise(IN SCode INT)
-SELECT c.CategoryName AS Name, sp.*, sp.SalePrice AS SalesPrice, sp.SaleUnit AS SalesUnit, sp.MaxStock - sp.Stock - sp.OrderedQty AS Ordered,
-  (sp.MaxStock - sp.Stock - sp.OrderedQty) * sp.PurchasePrice AS Value, sp.CurMonthQty AS CurMonthSaleQty, sp.PrevMonthQty AS PrevMonthSaleQty
-FROM StoreProducts sp JOIN Categories c ON c.CategoryCode = sp.CategoryCode
-WHERE sp.StoreCode = SCode AND sp.Stock < sp.MinStock ORDER BY Name, sp.ProductName//
-
-CREATE PROCEDURE ssp_GetProducts4AutoIndentSupplierwise(IN SCode INT)
-SELECT su.SupplierName AS Name, sp.*, sp.SalePrice AS SalesPrice, sp.SaleUnit AS SalesUnit, sp.MaxStock - sp.Stock - sp.OrderedQty AS Ordered,
-  (sp.MaxStock - sp.Stock - sp.OrderedQty) * sp.PurchasePrice AS Value, sp.CurMonthQty AS CurMonthSaleQty, sp.PrevMonthQty AS PrevMonthSaleQty
-FROM StoreProducts sp JOIN Suppliers su ON su.SupplierCode = sp.SupplierCode
-WHERE sp.StoreCode = SCode AND sp.Stock < sp.MinStock ORDER BY Name, sp.ProductName//
+CREATE PROCEDURE ssp_GetProducts4AutoIndentMfrwise(IN SCode INT) CALL GetProducts4AutoIndent('Manufacturer', SCode)//
+CREATE PROCEDURE ssp_GetProducts4AutoIndentBrandwise(IN SCode INT) CALL GetProducts4AutoIndent('Brand', SCode)//
+CREATE PROCEDURE ssp_GetProducts4AutoIndentCategorywise(IN SCode INT) CALL GetProducts4AutoIndent('Category', SCode)//
+CREATE PROCEDURE ssp_GetProducts4AutoIndentSupplierwise(IN SCode INT) CALL GetProducts4AutoIndent('Supplier', SCode)//
 
 -- Bulk indent: the store's products of one product type; MaxStkLev is what fills the stock up to its maximum.
 CREATE PROCEDURE ssp_GetProducts4BulkIndent(IN SCode INT, IN ProdType VARCHAR(20))

@@ -16,7 +16,7 @@ dotnet build "$ROOT/src/FennorenWebeShopaidIndentPrintUt.vbproj" -nologo -v q >"
 rm -rf "$RUN/db" && mkdir -p "$RUN/db"
 mariadb-install-db --no-defaults --user="$(id -un)" --datadir="$RUN/db" --auth-root-authentication-method=normal >"$RUN/mariadb-install.log" 2>&1
 mariadbd --no-defaults --user="$(id -un)" --datadir="$RUN/db" --socket="$RUN/mariadb.sock" --port="$DB_PORT" \
-  --bind-address=127.0.0.1 --pid-file="$RUN/mariadb.pid" --lower-case-table-names=0 >"$RUN/mariadb.log" 2>&1 &
+  --bind-address=127.0.0.1 --pid-file="$RUN/mariadb.pid" --lower-case-table-names=0 --sql-mode=NO_ENGINE_SUBSTITUTION >"$RUN/mariadb.log" 2>&1 &
 for i in $(seq 1 60); do mariadb-admin --socket="$RUN/mariadb.sock" -uroot ping >/dev/null 2>&1 && break; sleep 1; done
 SQL=(mariadb --socket="$RUN/mariadb.sock" -uroot)
 "${SQL[@]}" -e "CREATE DATABASE shopaid; CREATE USER 'shopaid'@'127.0.0.1' IDENTIFIED BY 'shopaid'; GRANT ALL ON shopaid.* TO 'shopaid'@'127.0.0.1';"

@@ -146,7 +146,7 @@ Partial Public Class DownloadCSV
             PageTitle = PageTitle.Replace("&nbsp;", " ")
 
             Dim LoadEancode As Integer = 1
-            LoadEancode = CInt(Helper.GetOptionValue4ParamKey("LoadEANCode4CSV", CInt(LoginStoreCode), Con, Nothing))
+            LoadEancode = CInt(Helper.GetOptionValue4ParamKey("LoadEANCode4CSV", CInt(LoggedUser), Con, Nothing))
 
 
             Cmd = Factory.CreateCommand(Con)

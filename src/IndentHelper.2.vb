@@ -178,9 +178,6 @@ Partial Public Class IndentHelper
     Public Shared Function GetPendingPODetails(ByVal RegionCode As Object, ByVal StoreCode As Object, ByVal Con As DbConnection, ByVal POSeries As String, ByVal PONumber As Integer, ByVal PODate As Date, ByVal POType As Byte) As String
         Dim Com As DbCommand
         Dim Read As DbDataReader
-        ' These values are declared once for the whole result set and are not reset for each
-        ' row. When a column is NULL in one row, that row's tax is computed with the value
-        ' left over from an earlier row, or zero if no earlier row had one.
         Dim iTaxPercentOnMRP As Double
         Dim iTaxPercentOnPurchasePrice As Double
         Dim iOrdered As Integer = 0
@@ -208,6 +205,11 @@ Partial Public Class IndentHelper
                 Doc.LoadXml("<AutoPOInfo></AutoPOInfo>")
                 Do While Read.Read
                     El = Doc.CreateElement("Product")
+                    iTaxPercentOnMRP = 0
+                    iTaxPercentOnPurchasePrice = 0
+                    iOrdered = 0
+                    dMRP = 0.0
+                    dPurchasePrice = 0.0
                     ' Format with "FIXED" produces text with two decimals, which is converted
                     ' back to Double. The price is therefore rounded to two places before it
                     ' is used in the tax: 12.3456 becomes "12.35" and then 12.35.

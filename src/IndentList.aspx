@@ -20,7 +20,7 @@ function filters() {
 }
 function printCopy() {
   post("ShowIndentCopy4Print.aspx", { IndentDate: v("IndentDate"), IndentSeries: v("IndentSeries"), IndentNo: v("IndentNo"),
-    SCode: v("ASBStore_Value"), RCode: v("ASBRegion_Value"), Status: v("Status") == "1", Type: v("Type") });
+    SCode: v("ASBStore_Value"), RCode: v("ASBRegion_Value"), Status: v("CopyStatus"), Type: v("CopyType") });
 }
 </script>
 </head>
@@ -40,8 +40,10 @@ function printCopy() {
 <tr><td>Date</td><td><select id="DateType"><option value="1">Indent date</option><option value="2">Delivery date</option></select></td>
     <td colspan="2"><button type="button" id="btnShow" onclick="post('ShowIndentList.aspx', filters())">Show</button>
     <button type="button" id="btnCSV" onclick="post('DownloadCSV.aspx', filters())">Download CSV</button></td></tr>
-<tr><td>Print copy</td><td colspan="3"><input type="text" id="IndentDate" placeholder="indent date" /> <input type="text" id="IndentSeries" placeholder="series" />
-    <input type="text" id="IndentNo" placeholder="number" /> <button type="button" id="btnPrintCopy" onclick="printCopy()">Print copy</button></td></tr>
+<tr><td>Print copy</td><td colspan="3"><input type="text" id="IndentDate" placeholder="yyyy-mm-dd" /> <input type="text" id="IndentSeries" placeholder="series" />
+    <input type="text" id="IndentNo" placeholder="number" />
+    <select id="CopyStatus"><option value="true">Pending</option><option value="false">Processed</option></select>
+    <select id="CopyType"><option>Manual</option><option>Auto</option></select> <button type="button" id="btnPrintCopy" onclick="printCopy()">Print copy</button></td></tr>
 </table>
 <input type="hidden" id="hdnPrint" runat="server" />
 <input type="hidden" id="hdnIsWarehouse" runat="server" />
@@ -52,6 +54,8 @@ function printCopy() {
 <input type="hidden" id="hdnMessage" runat="server" />
 <input type="hidden" id="hdnUserName" runat="server" />
 <input type="hidden" id="hdnLoggedUser" runat="server" />
+<div id="msg"></div>
+<script type="text/javascript">document.getElementById("msg").innerHTML = v("hdnMessage"); document.getElementById("btnCSV").disabled = !Number(v("hdnCanExport"));</script>
 </form>
 </body>
 </html>

@@ -14,11 +14,11 @@ Public Class IndentHelperPart1Tests
         Db.Exec("INSERT INTO Taxes (TaxCode, Description, LocalSalesTax, TaxonMRP) VALUES (6001, 'H6 LST 5', 5, 0), (6002, 'H6 MRP 12.5', NULL, 12.5)")
         Db.Exec("INSERT INTO Products (ProductCode, ProductName, AlternateProductCodes, EANCode, UnitCode, PurchaseUnit, MRP, PurchasePrice, VAT, ManufacturerCode, PurchaseTaxCode, SalePrice, SaleUnit) VALUES " &
                 "(6001, 'H6 Shirt', 'H6ALT1', 'H6EAN1', 6001, 2, 100, 40, 5, 6001, 6001, 90, 1), (6002, 'H6 Cap', 'H6ALT2', 'H6EAN2', 6001, 1, 150, 90, 12, NULL, 6002, 140, 1)")
-        Db.Exec("INSERT INTO Stock (StoreCode, ProductCode, MinStock, MaxStock) VALUES (6002, 6001, 3, 30), (6002, 6002, 1, 10)")
+        Db.Exec("INSERT INTO Stock (StoreCode, ProductCode, Stock, MinStock, MaxStock) VALUES (6002, 6001, 4, 3, 30), (6002, 6002, NULL, 1, 10), (6001, 6001, 8, NULL, NULL)")
         Db.Exec("INSERT INTO ProductAttributes VALUES ('Season', 'Summer', 'Summer'), ('Size', 'M', 'M'), ('Color', 'Blue', 'Blue'), ('Gender', 'Men', 'Men'), " &
                 "('GarmentType', 'Shirt', 'Shirt'), ('ToonLabel', 'None', 'None'), ('AgeGroup', 'Adult', 'Adult')")
         Db.Exec("INSERT INTO Batches (StoreCode, BatchID, ProductCode, AlphaBatchID, BatchDescription, Stock, SeasonCode, SizeCode, ColorCode, GenderCode, GarmentTypeCode, ToonLabelCode, AgeGroupCode) VALUES " &
-                "(6001, 600101, 6001, 'H6-A1', 'Blue M', 8, 'Summer', 'M', 'Blue', 'Men', 'Shirt', 'None', 'Adult'), (6002, 600101, 6001, 'H6-A1', 'Blue M', 4, NULL, NULL, NULL, NULL, NULL, NULL, NULL)")
+                "(6001, 600101, 6001, 'H6-A1', 'Blue M', 80, 'Summer', 'M', 'Blue', 'Men', 'Shirt', 'None', 'Adult'), (6002, 600101, 6001, 'H6-A1', 'Blue M', 40, NULL, NULL, NULL, NULL, NULL, NULL, NULL)")
         ' The indent copied on screen and in print: pending 6001 and processed 6002.
         AddIndent("Pending", 6002, 6001, Day, 6001)
         AddLine("Pending", 6002, Day, 6001, 1, 6001, 5, 2, 100, 600101)
@@ -103,8 +103,12 @@ Public Class IndentHelperPart1Tests
     End Sub
 
     <Fact>
-    Public Sub IndentCopyForPrintGarments()
+    Public Sub IndentCopyForPrintHeaderAndGarments()
         Using Con As DbConnection = Db.Open()
+            Assert.Equal("10:30:00", Nodes(IndentHelper.GetIndentCopyHeader4Print(Con, Params(6001), True), "//Indent")(0).Attributes("IndentTime").Value)
+            ' Another region's indent is not printed.
+            Assert.Equal("No Record Found", IndentHelper.GetIndentCopyHeader4Print(Con, Params(6001, 61), True))
+            Assert.Equal("No Record Found", IndentHelper.GetIndentCopyDetail4Print(Con, Params(6001, 61), True))
             Dim Lines = Nodes(IndentHelper.GetIndentCopyDetail4Print4Garments(Con, Params(6001), True), "//IndentDetail")
             Assert.Equal(2, Lines.Count)
             Assert.Equal("6001", Lines(0).Attributes("ProductCode").Value)
@@ -136,7 +140,7 @@ Public Class IndentHelperPart1Tests
 
             Dim Lines = Nodes(IndentHelper.GetPendingPODetails(60, 6002, Con, "H6", 6001, PODate, 2), "/AutoPOInfo/Product")
             Assert.Equal(2, Lines.Count)
-            ' 10 x 40.00 x 5% on the purchase price; 2 x 150.00 x 12.5% on the MRP.
+            ' 10 x 40.00 x 5% on the purchase price; 2 x 150.00 x 12.5% on the MRP (no tax on the purchase price).
             Assert.Equal(20.0, CDbl(Lines(0).Attributes("VATAmount").Value), 6)
             Assert.Equal(37.5, CDbl(Lines(1).Attributes("VATAmount").Value), 6)
             Assert.Equal("400.00", Lines(0).Attributes("Value").Value)

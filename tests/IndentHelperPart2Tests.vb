@@ -23,11 +23,11 @@ Public Class IndentHelperPart2Tests
             "ManufacturerCode, BrandCode, CategoryCode, SubCategoryCode, SubCategoryIICode, SupplierCode, ProductType, PurchaseTaxCode, SalesTaxCode, " &
             "SalePrice, SaleUnit, ItemCost, IndentUOMCode, AllowFractions, DoNotCheckStock, IsActive) VALUES " &
             "(7101, 'H7 Rice', 'H7RICE', 'H7EAN1', 7001, 4, 45.5, 40, 7001, 7001, 7001, 7002, 7003, 7001, 'H7Grocery', 7001, 7002, 44, 1, 42, 7001, 1, 1, 1)," &
-            "(7102, 'H7 Oil', '', '', 7001, 1, 20, 15, 7001, 7001, 7001, NULL, NULL, 7001, 'H7Grocery', NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL)," &
-            "(7103, 'H7 Salt', '', '', 0, 1, 5, 4, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL)," &
-            "(7104, 'H7 Soap', '', '', 7001, 1, 30, 25, NULL, NULL, NULL, NULL, NULL, NULL, 'H7Grocery', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL)," &
-            "(7106, 'H7 Tee S', 'H7TEE', '', 0, 1, 300, 200, NULL, NULL, NULL, NULL, NULL, NULL, 'H7Garment', 7001, 7001, NULL, 1, NULL, NULL, NULL, NULL, 1)," &
-            "(7107, 'H7 Tee M', 'H7TEE', '', 0, 1, 300, 200, NULL, NULL, NULL, NULL, NULL, NULL, 'H7Garment', NULL, NULL, NULL, 1, NULL, NULL, NULL, NULL, 0);" &
+            "(7102, 'H7 Oil', NULL, NULL, 7001, 1, 20, 15, 7001, 7001, 7001, NULL, NULL, 7001, 'H7Grocery', NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL)," &
+            "(7103, 'H7 Salt', NULL, NULL, 0, 1, 5, 4, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL)," &
+            "(7104, 'H7 Soap', NULL, NULL, 7001, 1, 30, 25, NULL, NULL, NULL, NULL, NULL, NULL, 'H7Grocery', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL)," &
+            "(7106, 'H7 Tee S', 'H7TEE', NULL, 0, 1, 300, 200, NULL, NULL, NULL, NULL, NULL, NULL, 'H7Garment', 7001, 7001, NULL, 1, NULL, NULL, NULL, NULL, 1)," &
+            "(7107, 'H7 Tee M', 'H7TEE', NULL, 0, 1, 300, 200, NULL, NULL, NULL, NULL, NULL, NULL, 'H7Garment', NULL, NULL, NULL, 1, NULL, NULL, NULL, NULL, 0);" &
             "UPDATE Products SET StyleCode = 'H7ST' WHERE ProductCode IN (7106, 7107);" &
             "INSERT INTO ProductUOM VALUES (7101, 7001, 10), (7101, 7002, NULL), (7104, 7001, 5);" &
             "INSERT INTO Stock (StoreCode, ProductCode, Stock, MinStock, MaxStock, CurMonthQty, PrevMonthQty) VALUES " &
@@ -139,14 +139,16 @@ Public Class IndentHelperPart2Tests
     <Fact>
     Public Sub ProductCodeLookupsFindTheProductOrZero()
         Using C = Db.Open()
-            Assert.Equal({7101, 0}, {IndentHelper.GetProductCode4EANCode("H7EAN1", C), IndentHelper.GetProductCode4EANCode("H7EAN9", C)})
+            ' Products without a code hold NULL, which no code, not even "", finds.
+            Assert.Equal({7101, 0, 0}, {IndentHelper.GetProductCode4EANCode("H7EAN1", C), IndentHelper.GetProductCode4EANCode("H7EAN9", C), IndentHelper.GetProductCode4EANCode("", C)})
             Assert.Equal({7101, 0}, {IndentHelper.GetProductCode4AlphaBatchID("H7B1", 7002, C), IndentHelper.GetProductCode4AlphaBatchID("H7B1", 7003, C)})
             Assert.Equal({7101, 0}, {IndentHelper.GetProductCode4BatchID(7002, 7002, C), IndentHelper.GetProductCode4BatchID(7002, 7003, C)})
-            Assert.Equal({7101, 7106, 7107, 7106, 0}, {IndentHelper.GetProductCode("H7EAN1", 7002, 1, C), IndentHelper.GetProductCode("H7T1", 7002, 2, C),
-                IndentHelper.GetProductCode(7007, 7002, 3, C), IndentHelper.GetProductCode("H7TEE", 7002, 4, C), IndentHelper.GetProductCode("H7T1", 7003, 2, C)})
+            Assert.Equal({7101, 7106, 7107, 7106, 0, 0}, {IndentHelper.GetProductCode("H7EAN1", 7002, 1, C), IndentHelper.GetProductCode("H7T1", 7002, 2, C),
+                IndentHelper.GetProductCode(7007, 7002, 3, C), IndentHelper.GetProductCode("H7TEE", 7002, 4, C), IndentHelper.GetProductCode("H7T1", 7003, 2, C), IndentHelper.GetProductCode("", 7002, 1, C)})
             Dim T = IndentHelper.GetProductCode4AlternateCode("H7TEE", C).Tables(0)
             Assert.Equal("7106:1:0:0,7107:0:0:0", String.Join(",", T.Rows.Cast(Of DataRow).Select(Function(R) String.Join(":", R.ItemArray))))
             Assert.Equal(0, IndentHelper.GetProductCode4AlternateCode("H7NONE", C).Tables(0).Rows.Count)
+            Assert.Equal(0, IndentHelper.GetProductCode4AlternateCode("", C).Tables(0).Rows.Count)
         End Using
     End Sub
 

@@ -113,12 +113,13 @@ Public Class IndentListGridTests
     End Sub
 
     <Fact>
-    Public Sub CsvWritesPlainEANCodeWhenOptionIsOff()
-        Db.Exec("UPDATE Options SET ParamValue = '0' WHERE ParamKey = 'LoadEANCode4CSV' AND StoreCode = 0")
+    Public Sub CsvWritesPlainEANCodeWhenTheStoresOptionIsOff()
+        ' Store 0's default stays 1: the posted LoggedUser's own option applies.
+        Db.Exec("INSERT INTO Options VALUES ('LoadEANCode4CSV', 3001, '0')")
         Try
             Assert.Contains(",G3 Rice; 5kg,3000000000011,10.000,", Csv(Form()))
         Finally
-            Db.Exec("UPDATE Options SET ParamValue = '1' WHERE ParamKey = 'LoadEANCode4CSV' AND StoreCode = 0")
+            Db.Exec("DELETE FROM Options WHERE ParamKey = 'LoadEANCode4CSV' AND StoreCode = 3001")
         End Try
     End Sub
 

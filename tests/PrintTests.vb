@@ -36,10 +36,10 @@ Public Class PrintTests
         Next
     End Sub
 
-    Private Shared Function PrintCopy(ByVal Store As Integer, ByVal Number As Integer, ByVal Pending As Boolean) As String
+    Private Shared Function PrintCopy(ByVal Store As Integer, ByVal Number As Integer, ByVal Pending As Boolean, Optional ByVal Region As String = "41") As String
         Return New Browser().PostText("ShowIndentCopy4Print.aspx", New Dictionary(Of String, String) From {
             {"IndentDate", "2030-04-10"}, {"IndentSeries", "P4"}, {"IndentNo", CStr(Number)}, {"SCode", CStr(Store)},
-            {"RCode", ""}, {"Status", If(Pending, "true", "false")}, {"Type", "Manual"}})
+            {"RCode", Region}, {"Status", If(Pending, "true", "false")}, {"Type", "Manual"}})
     End Function
 
     Private Shared Function PrintList(ByVal Type As String) As String
@@ -82,10 +82,11 @@ Public Class PrintTests
     End Sub
 
     <Fact>
-    Public Sub IndentOfUnknownStoreShowsTheProcedureText()
-        Dim Html = PrintCopy(4999, 3, True)
-        Assert.Contains("Store 4999 not found-ssp_GetStoreDetails4PrintOut", Html)
-        Assert.DoesNotContain("id=""rptViewer""", Html)
+    Public Sub IndentOfUnknownStoreOrAnotherRegionIsRefused()
+        For Each Html In {PrintCopy(4999, 3, True), PrintCopy(4002, 1, True, "42")}
+            Assert.Contains("Data at the root level is invalid", Html)
+            Assert.DoesNotContain("id=""rptViewer""", Html)
+        Next
     End Sub
 
     <Fact>
