@@ -15,7 +15,6 @@ Namespace DevExpress.XtraPivotGrid
     Public Enum PivotArea
         RowArea
         ColumnArea
-        FilterArea
         DataArea
     End Enum
 End Namespace
@@ -68,7 +67,6 @@ Namespace DevExpress.Web.ASPxPivotGrid
     Public Class PivotFieldDisplayTextEventArgs
         Inherits EventArgs
         Public Property Field As PivotGridField
-        Public Property Value As Object
         Public Property DisplayText As String
     End Class
 
@@ -175,7 +173,7 @@ Namespace DevExpress.Web.ASPxPivotGrid
         End Sub
 
         Private Function DisplayText(ByVal Field As PivotGridField, ByVal Value As Object) As String
-            Dim E As New PivotFieldDisplayTextEventArgs With {.Field = Field, .Value = Value, .DisplayText = Convert.ToString(Value)}
+            Dim E As New PivotFieldDisplayTextEventArgs With {.Field = Field, .DisplayText = Convert.ToString(Value)}
             RaiseEvent FieldValueDisplayText(Me, E)
             Return E.DisplayText
         End Function

@@ -33,7 +33,6 @@ Namespace DevExpress.Web
 
     Public Enum GridViewRowType
         Data
-        Group
         Header
         Footer
         Title
@@ -66,8 +65,6 @@ Namespace DevExpress.Web
     Public Class ASPxGridViewTableRowEventArgs
         Inherits EventArgs
         Public Property Row As TableRow
-        Public Property RowType As GridViewRowType
-        Public Property VisibleIndex As Integer
     End Class
 
     Public Class ASPxGridViewExportRenderingEventArgs
@@ -180,7 +177,7 @@ Namespace DevExpress.Web
             Return Texts
         End Function
 
-        Private Function NewRow(ByVal RowType As GridViewRowType, ByVal VisibleIndex As Integer, ByVal Texts As String()) As TableRow
+        Private Function NewRow(ByVal RowType As GridViewRowType, ByVal Texts As String()) As TableRow
             Dim Row As New TableRow
             For Each Text As String In Texts
                 If RowType = GridViewRowType.Header Then
@@ -189,7 +186,7 @@ Namespace DevExpress.Web
                     Row.Cells.Add(New TableCell With {.Text = HttpUtility.HtmlEncode(Text)})
                 End If
             Next
-            RaiseEvent HtmlRowCreated(Me, New ASPxGridViewTableRowEventArgs With {.Row = Row, .RowType = RowType, .VisibleIndex = VisibleIndex})
+            RaiseEvent HtmlRowCreated(Me, New ASPxGridViewTableRowEventArgs With {.Row = Row})
             Return Row
         End Function
 
@@ -202,12 +199,11 @@ Namespace DevExpress.Web
                 Title.Cells.Add(New TableCell With {.Text = SettingsText.Title, .ColumnSpan = Math.Max(ColumnList.Count, 1), .HorizontalAlign = Styles.TitlePanel.HorizontalAlign})
                 Grid.Rows.Add(Title)
             End If
-            Grid.Rows.Add(NewRow(GridViewRowType.Header, -1, HeaderTexts()))
-            Dim Rows As List(Of String()) = RowTexts()
-            For Index As Integer = 0 To Rows.Count - 1
-                Grid.Rows.Add(NewRow(GridViewRowType.Data, Index, Rows(Index)))
+            Grid.Rows.Add(NewRow(GridViewRowType.Header, HeaderTexts()))
+            For Each Texts As String() In RowTexts()
+                Grid.Rows.Add(NewRow(GridViewRowType.Data, Texts))
             Next
-            If TotalTexts() IsNot Nothing Then Grid.Rows.Add(NewRow(GridViewRowType.Footer, -1, TotalTexts()))
+            If TotalTexts() IsNot Nothing Then Grid.Rows.Add(NewRow(GridViewRowType.Footer, TotalTexts()))
             Grid.RenderControl(writer)
         End Sub
 

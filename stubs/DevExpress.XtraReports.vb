@@ -15,7 +15,6 @@ Namespace DevExpress.XtraReports.UI
         Public Property UseFont As Boolean = True
         Public Property UseBorders As Boolean = True
         Public Property UseBorderColor As Boolean = True
-        Public Property UsePadding As Boolean = True
     End Class
 
     ''' <summary>A binding of a control's property to "Table.Column" of a data source.</summary>

@@ -39,7 +39,7 @@ Namespace Fennoren
             Me.Inner = Inner
         End Sub
 
-        Public Shared Function ToMariaDb(ByVal Sql As String) As String
+        Private Shared Function ToMariaDb(ByVal Sql As String) As String
             Sql = Regex.Replace(Sql, "\bISNULL\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
             Return Regex.Replace(Sql, "\bWITH\s*\(\s*NOLOCK\s*\)", "", RegexOptions.IgnoreCase)
         End Function
@@ -226,10 +226,6 @@ Namespace Fennoren.Shopaid.Data4Sql
         Inherits DataObject
         Private Const SelectSql As String = "SELECT * FROM Regions"
 
-        Public Sub New(ByVal Condition As String, ByVal Con As DbConnection)
-            Load(SelectSql, Condition, Con, Nothing, Nothing)
-        End Sub
-
         Public Sub New(ByVal Condition As String, ByVal Con As DbConnection, ByVal Trans As DbTransaction, ByVal ForUpdate As Boolean, ByVal LockType As DBRowLockType, ByVal LoadChildren As Boolean, ByVal Params As Hashtable)
             Load(SelectSql, Condition, Con, Trans, Params)
         End Sub
@@ -249,10 +245,6 @@ Namespace Fennoren.Shopaid.Data4Sql
             Load(SelectSql, Condition, Con, Nothing, Nothing)
         End Sub
 
-        Public Sub New(ByVal Condition As String, ByVal Con As DbConnection, ByVal Trans As DbTransaction, ByVal ForUpdate As Boolean, ByVal LockType As DBRowLockType, ByVal LoadChildren As Boolean, ByVal Params As Hashtable)
-            Load(SelectSql, Condition, Con, Trans, Params)
-        End Sub
-
         Public ReadOnly Property ProductCode As Integer
             Get
                 Return CInt(Value("ProductCode"))
@@ -266,10 +258,6 @@ Namespace Fennoren.Shopaid.Data4Sql
 
         Public Sub New(ByVal Condition As String, ByVal Con As DbConnection)
             Load(SelectSql, Condition, Con, Nothing, Nothing)
-        End Sub
-
-        Public Sub New(ByVal Condition As String, ByVal Con As DbConnection, ByVal Trans As DbTransaction, ByVal ForUpdate As Boolean, ByVal LockType As DBRowLockType, ByVal LoadChildren As Boolean, ByVal Params As Hashtable)
-            Load(SelectSql, Condition, Con, Trans, Params)
         End Sub
 
         Public ReadOnly Property IndentDate As Date
