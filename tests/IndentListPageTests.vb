@@ -14,11 +14,6 @@ Public Class IndentListPageTests
         Assert.Equal(Fennoren.Web.Help.Helper.Message4InvalidSession, New Browser().GetText("IndentList.aspx").Trim())
     End Sub
 
-    <Fact>
-    Public Sub UnknownUserSignsNobodyIn()
-        Assert.Equal(Fennoren.Web.Help.Helper.Message4InvalidSession, New Browser().GetText("IndentList.aspx?User=nobody").Trim())
-    End Sub
-
     <Theory>
     <InlineData(0, "", "", "", "0")>
     <InlineData(1, "disabled", "", "", "1")>

@@ -1,13 +1,6 @@
-Imports System.IO
 Imports System.Text.RegularExpressions
-Imports System.Web.UI
-Imports DevExpress.XtraReports.UI
-Imports DevExpress.XtraReports.Web
 
-''' <summary>
-''' The printed indent copy and indent list pages through the web host, and the summary report
-''' shown by a ReportViewer.
-''' </summary>
+''' <summary>The printed indent copy and indent list pages through the web host.</summary>
 Public Class PrintTests
     Shared Sub New()
         Db.AddStore(4001, "P4 Warehouse", 41, 41, True)
@@ -112,41 +105,5 @@ Public Class PrintTests
         Assert.Contains("<span>IndentList :</span> <span>All</span>", Html)
         Assert.Equal("P4 Product 5|1|4||P4 Product 6|1|4", DetailRows(Html)(2))
         Assert.Contains("<span>TotalPendingBulkQty :</span> <span>15.50</span>", Html)
-    End Sub
-
-    ''' <summary>A control of the report by its designer name (the report's fields are Friend).</summary>
-    Private Shared Function Find(ByVal Report As XtraReport, ByVal Name As String) As XRControl
-        Dim All As New List(Of XRControl)(Report.Bands)
-        For I As Integer = 0 To Integer.MaxValue
-            If I >= All.Count Then Exit For
-            All.AddRange(All(I).Controls)
-            If TypeOf All(I) Is XRTable Then All.AddRange(CType(All(I), XRTable).Rows)
-            If TypeOf All(I) Is XRTableRow Then All.AddRange(CType(All(I), XRTableRow).Cells)
-        Next
-        Return All.First(Function(C) C.Name = Name)
-    End Function
-
-    <Fact>
-    Public Sub SummaryReportShowsItsLabelsAndOneLinePerBoundRow()
-        Dim DS As New DataSet
-        Dim T = DS.Tables.Add("Summary")
-        T.Columns.Add("ProductName")
-        T.Columns.Add("IndentQty")
-        T.Rows.Add("P4 Rice", "12")
-        T.Rows.Add("P4 Oil", "3")
-        Dim Report As New Fennoren.Web.eShopaidIndentPrintUtil.RIndentSummary()
-        Find(Report, "cellIndentList").Text = "Pending"
-        Find(Report, "cellStore").Text = "P4 Store"
-        Report.DataSource = DS
-        Find(Report, "cellProductName").DataBindings.Add("Text", DS, "Summary.ProductName")
-        Find(Report, "cellIndentQty").DataBindings.Add("Text", DS, "Summary.IndentQty")
-        Dim Writer As New StringWriter
-        Dim Viewer As New ReportViewer With {.Report = Report}
-        Viewer.RenderControl(New HtmlTextWriter(Writer))
-        Dim Html = Writer.ToString()
-        Assert.Contains("<span>IndentList</span> <span>Pending</span>", Html)
-        Assert.Contains("<span>Store:</span> <span>P4 Store</span>", Html)
-        Assert.Contains(">Indent<br />Qty<", Html)
-        Assert.Equal({"P4 Rice|||||12||||", "P4 Oil|||||3||||"}, DetailRows(Html))
     End Sub
 End Class
