@@ -20,22 +20,14 @@ Public Class IndentHelperPart1Tests
         Db.Exec("INSERT INTO Batches (StoreCode, BatchID, ProductCode, AlphaBatchID, BatchDescription, Stock, SeasonCode, SizeCode, ColorCode, GenderCode, GarmentTypeCode, ToonLabelCode, AgeGroupCode) VALUES " &
                 "(6001, 600101, 6001, 'H6-A1', 'Blue M', 8, 'Summer', 'M', 'Blue', 'Men', 'Shirt', 'None', 'Adult'), (6002, 600101, 6001, 'H6-A1', 'Blue M', 4, NULL, NULL, NULL, NULL, NULL, NULL, NULL)")
         ' The indent copied on screen and in print: pending 6001 and processed 6002.
-        AddIndent("Pending", 6002, 6001, Day, 6001)
-        AddLine("Pending", 6002, Day, 6001, 1, 6001, 5, 2, 100, 600101)
-        AddLine("Pending", 6002, Day, 6001, 2, 6002, 2.5, 0, 150)
-        AddIndent("Processed", 6002, 6001, Day, 6002)
-        AddLine("Processed", 6002, Day, 6002, 1, 6002, 4, 4, 150)
+        H6Indent("Pending", 6001, Day, 6001).AddLine(1, 6001, 5, 2, 100, Batch:=600101).AddLine(2, 6002, 2.5, 0, 150)
+        H6Indent("Processed", 6001, Day, 6002).AddLine(1, 6002, 4, 4, 150)
     End Sub
 
-    Private Shared Sub AddIndent(ByVal Prefix As String, ByVal Store As Integer, ByVal Warehouse As Integer, ByVal IDate As Date, ByVal Number As Integer, Optional ByVal TransID As Integer = 29)
-        Db.Exec("INSERT INTO " & Prefix & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode, IndentType, Remarks, TransID, IndentTime) " &
-                "VALUES (@p0, @p1, 'H6', @p2, @p3, @p4, 'urgent', @p5, '10:30:00')", Store, IDate, Number, Warehouse, If(TransID = 35, "Auto", "Manual"), TransID)
-    End Sub
-
-    Private Shared Sub AddLine(ByVal Prefix As String, ByVal Store As Integer, ByVal IDate As Date, ByVal Number As Integer, ByVal SNo As Integer, ByVal Product As Integer, ByVal Qty As Decimal, ByVal Sent As Decimal, ByVal MRP As Decimal, Optional ByVal Batch As Object = Nothing)
-        Db.Exec("INSERT INTO " & Prefix & "IndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity, MRP, BatchID) " &
-                "VALUES (@p0, @p1, 'H6', @p2, @p3, @p4, @p5, @p6, @p7, @p8)", Store, IDate, Number, SNo, Product, Qty, Sent, MRP, Batch)
-    End Sub
+    ''' <summary>An indent of store 6002 in series H6, remarked "urgent" at 10:30.</summary>
+    Private Shared Function H6Indent(ByVal Kind As String, ByVal Warehouse As Integer, ByVal IDate As Date, ByVal Number As Integer, Optional ByVal Auto As Boolean = False) As Indent
+        Return Db.AddIndent(Kind, 6002, Warehouse, IDate, "H6", Number, Auto, Remarks:="urgent", IndentTime:="10:30:00")
+    End Function
 
     Private Shared Function Params(ByVal Number As Integer, Optional ByVal RCode As Integer = 60) As Hashtable
         Return New Hashtable From {{"gDate", "2024-03-05"}, {"gSeries", "H6"}, {"gNumber", CStr(Number)}, {"SCode", "6002"}, {"RCode", CStr(RCode)}}
@@ -155,10 +147,8 @@ Public Class IndentHelperPart1Tests
         Db.AddStore(6003, "H6 Processing WH", 60, 60, True)
         Db.Exec("INSERT INTO IndentProductGroup VALUES (6001, 'H6 Apparel')")
         Db.Exec("INSERT INTO WebSettings VALUES ('Precision4Quantity', 6002, '1')")
-        AddIndent("Pending", 6002, 6003, Day, 6030)
-        AddLine("Pending", 6002, Day, 6030, 1, 6001, 2.25, 0, 100)
-        AddIndent("Pending", 6002, 6003, Day, 6031, 35)
-        AddLine("Pending", 6002, Day, 6031, 1, 6002, 1, 0, 150)
+        H6Indent("Pending", 6003, Day, 6030).AddLine(1, 6001, 2.25, 0, 100)
+        H6Indent("Pending", 6003, Day, 6031, Auto:=True).AddLine(1, 6002, 1, 0, 150)
         Db.Exec("UPDATE PendingIndentHeader SET IndentProductGroupCode = 6001, PickNoteID = 77 WHERE StoreCode = 6002 AND IndentNumber = 6031")
         Dim Manual As String = Nothing, Auto As String = Nothing, None As String = Nothing
         Db.InRequest(6002, Sub()
@@ -185,9 +175,7 @@ Public Class IndentHelperPart1Tests
 
     <Fact>
     Public Sub LinesOfAPendingIndentWithOrWithoutTransaction()
-        AddIndent("Pending", 6002, 6001, Day, 6040)
-        AddLine("Pending", 6002, Day, 6040, 1, 6001, 5, 5, 100)
-        AddLine("Pending", 6002, Day, 6040, 2, 6002, 3, 1, 150)
+        H6Indent("Pending", 6001, Day, 6040).AddLine(1, 6001, 5, 5, 100).AddLine(2, 6002, 3, 1, 150)
         Using Con As DbConnection = Db.Open()
             Dim All = IndentHelper.GetPendingIndentDetailsLoad("6002", "H6", 6001, "6040", "2024-03-05", "All", "0", "", Con).Tables("LoadIndentProducts")
             Assert.Equal(2, All.Rows.Count)
@@ -212,14 +200,10 @@ Public Class IndentHelperPart1Tests
     <Fact>
     Public Sub MovingAndDeletingPendingIndentsInsideTheCallersTransaction()
         Dim Old = Today.AddDays(-30)
-        AddIndent("Pending", 6002, 6001, Day, 6050)
-        AddLine("Pending", 6002, Day, 6050, 1, 6001, 2, 0, 100)
-        AddIndent("Pending", 6002, 6001, Today, 6051)
-        AddLine("Pending", 6002, Today, 6051, 1, 6001, 2, 2, 100)
-        AddIndent("Pending", 6002, 6001, Today, 6052)
-        AddLine("Pending", 6002, Today, 6052, 1, 6001, 2, 1, 100)
-        AddIndent("Pending", 6002, 6001, Old, 6053)
-        AddLine("Pending", 6002, Old, 6053, 1, 6001, 2, 1, 100)
+        H6Indent("Pending", 6001, Day, 6050).AddLine(1, 6001, 2, 0, 100)
+        H6Indent("Pending", 6001, Today, 6051).AddLine(1, 6001, 2, 2, 100)
+        H6Indent("Pending", 6001, Today, 6052).AddLine(1, 6001, 2, 1, 100)
+        H6Indent("Pending", 6001, Old, 6053).AddLine(1, 6001, 2, 1, 100)
         Dim Pending = Function(N As Integer) Count("SELECT COUNT(*) FROM PendingIndentHeader WHERE StoreCode = 6002 AND IndentNumber = @p0", N) + Count("SELECT COUNT(*) FROM PendingIndentDetails WHERE StoreCode = 6002 AND IndentNumber = @p0", N)
         Dim Processed = Function(N As Integer) Count("SELECT COUNT(*) FROM ProcessedIndentHeader WHERE StoreCode = 6002 AND IndentNumber = @p0", N) + Count("SELECT COUNT(*) FROM ProcessedIndentDetails WHERE StoreCode = 6002 AND IndentNumber = @p0", N)
         Using Con As DbConnection = Db.Open()
@@ -247,9 +231,8 @@ Public Class IndentHelperPart1Tests
     <Fact>
     Public Sub PendingIndentsPastTheirLifeTimeGoWithTheirRequestMap()
         Dim Old = Today.AddDays(-20001)
-        AddIndent("Pending", 6002, 6001, Old, 6060)
-        AddLine("Pending", 6002, Old, 6060, 1, 6001, 2, 0, 100)
-        AddIndent("Pending", 6002, 6001, Today.AddDays(-19999), 6061)
+        H6Indent("Pending", 6001, Old, 6060).AddLine(1, 6001, 2, 0, 100)
+        H6Indent("Pending", 6001, Today.AddDays(-19999), 6061)
         Db.Exec("INSERT INTO pos_requesttransmap (StoreCode, IndentDate, IndentSeries, IndentNumber) VALUES (6002, @p0, 'H6', 6060)", Old)
         Dim Left = Function() Count("SELECT (SELECT COUNT(*) FROM PendingIndentHeader WHERE StoreCode = 6002 AND IndentNumber IN (6060, 6061)) + " &
                                     "(SELECT COUNT(*) FROM PendingIndentDetails WHERE StoreCode = 6002 AND IndentNumber = 6060) + (SELECT COUNT(*) FROM pos_requesttransmap WHERE StoreCode = 6002)")
@@ -281,12 +264,8 @@ Public Class IndentHelperPart1Tests
     <Fact>
     Public Sub UnsuppliedProductsOfManualOrAutoIndents()
         Db.AddStore(6011, "H6 Unsupplied WH", 60, 60, True)
-        AddIndent("Pending", 6002, 6011, Day, 6070)
-        AddLine("Pending", 6002, Day, 6070, 1, 6001, 4, 1, 100)
-        AddLine("Pending", 6002, Day, 6070, 2, 6002, 2, 2, 150)
-        AddIndent("Pending", 6002, 6011, Day, 6071, 35)
-        AddLine("Pending", 6002, Day, 6071, 1, 6001, 3, 0, 100)
-        AddLine("Pending", 6002, Day, 6071, 2, 6002, 1, 0, 150)
+        H6Indent("Pending", 6011, Day, 6070).AddLine(1, 6001, 4, 1, 100).AddLine(2, 6002, 2, 2, 150)
+        H6Indent("Pending", 6011, Day, 6071, Auto:=True).AddLine(1, 6001, 3, 0, 100).AddLine(2, 6002, 1, 0, 150)
         Using Con As DbConnection = Db.Open()
             Dim Manual = IndentHelper.GetUnsuppliedProducts(Day, Day, 1, 6011, Con)
             Assert.Equal(1, Manual.Rows.Count)

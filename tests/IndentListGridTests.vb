@@ -11,16 +11,10 @@ Public Class IndentListGridTests
         Db.AddUser("g3user", 3001)
         Db.Exec("INSERT INTO WebSettings VALUES ('GridTitleAlignment', 3001, '0')")
         Db.Exec("INSERT INTO Products (ProductCode, ProductName, EANCode, MRP) VALUES (3001, 'G3 Rice, 5kg', '3000000000011', 450), (3002, 'G3 Oil', '3000000000028', 180)")
-        AddIndent("Processed", 3001, "2026-03-05", "2026-03-06", 9, 3001, 3, 3, 450)
-        AddIndent("Pending", 3001, "2026-03-10", "2026-03-20", 1, 3001, 10, 4, 450)
-        Db.Exec("INSERT INTO PendingIndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity, MRP, Remarks) VALUES (3001, '2026-03-10', 'G3', 1, 2, 3002, 5, 0, 180, '')")
-        AddIndent("Pending", 3002, "2026-03-11", "2026-04-05", 2, 3002, 7.5, 2, 180)
-        AddIndent("Pending", 3003, "2026-04-02", "2026-04-06", 3, 3002, 1, 0, 180)
-    End Sub
-
-    Private Shared Sub AddIndent(ByVal Kind As String, ByVal Store As Integer, ByVal IndentDate As String, ByVal Delivery As String, ByVal Number As Integer, ByVal Product As Integer, ByVal Qty As Decimal, ByVal Sent As Decimal, ByVal MRP As Decimal)
-        Db.Exec("INSERT INTO " & Kind & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode, DeliveryDate) VALUES (@p0, @p1, 'G3', @p2, 3000, @p3)", Store, IndentDate, Number, Delivery)
-        Db.Exec("INSERT INTO " & Kind & "IndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity, MRP, Remarks) VALUES (@p0, @p1, 'G3', @p2, 1, @p3, @p4, @p5, @p6, '')", Store, IndentDate, Number, Product, Qty, Sent, MRP)
+        Db.AddIndent("Processed", 3001, 3000, #2026-03-05#, "G3", 9, Delivery:=#2026-03-06#).AddLine(1, 3001, 3, 3, 450)
+        Db.AddIndent("Pending", 3001, 3000, #2026-03-10#, "G3", 1, Delivery:=#2026-03-20#).AddLine(1, 3001, 10, 4, 450).AddLine(2, 3002, 5, 0, 180)
+        Db.AddIndent("Pending", 3002, 3000, #2026-03-11#, "G3", 2, Delivery:=#2026-04-05#).AddLine(1, 3002, 7.5, 2, 180)
+        Db.AddIndent("Pending", 3003, 3000, #2026-04-02#, "G3", 3, Delivery:=#2026-04-06#).AddLine(1, 3002, 1, 0, 180)
     End Sub
 
     ''' <summary>The filter screen's fields: zone and region 3000, all stores unless one is given.</summary>

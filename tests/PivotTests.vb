@@ -13,19 +13,11 @@ Public Class PivotTests
         Db.AddUser("v5nostore", 5999)
         Db.Exec("INSERT INTO Units VALUES (5001, 'v5 Kg')")
         Db.Exec("INSERT INTO Products (ProductCode, ProductName, UnitCode, PurchaseUnit) VALUES (5001, 'v5 Rice', 5001, 4), (5002, 'v5 Oil', 5001, 2)")
-        AddIndent("Pending", 5002, "2031-05-02", {5001, 10.5, 2}, {5002, 3, 0})
-        AddIndent("Pending", 5003, "2031-05-03", {5001, 8, 0})
-        AddIndent("Processed", 5002, "2031-05-04", {5001, 5, 5})
+        Db.AddIndent("Pending", 5002, 5001, #2031-05-02#, "V5", 1).AddLine(1, 5001, 10.5, 2).AddLine(2, 5002, 3, 0)
+        Db.AddIndent("Pending", 5003, 5001, #2031-05-03#, "V5", 1).AddLine(1, 5001, 8, 0)
+        Db.AddIndent("Processed", 5002, 5001, #2031-05-04#, "V5", 1).AddLine(1, 5001, 5, 5)
         AddTransfer(1, 5002, "Manual", {5001, 6}, {5002, 4})
         AddTransfer(2, 5003, "Auto", {5001, 3.25})
-    End Sub
-
-    Private Shared Sub AddIndent(ByVal Kind As String, ByVal Store As Integer, ByVal IndentDate As String, ParamArray Lines As Object()())
-        Db.Exec("INSERT INTO " & Kind & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode) VALUES (@p0, @p1, 'V5', 1, 5001)", Store, IndentDate)
-        For I As Integer = 0 To Lines.Length - 1
-            Db.Exec("INSERT INTO " & Kind & "IndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity) VALUES (@p0, @p1, 'V5', 1, @p2, @p3, @p4, @p5)",
-                    Store, IndentDate, I + 1, Lines(I)(0), Lines(I)(1), Lines(I)(2))
-        Next
     End Sub
 
     Private Shared Sub AddTransfer(ByVal Number As Integer, ByVal ToStore As Integer, ByVal Type As String, ParamArray Lines As Object()())

@@ -13,19 +13,18 @@ Public Class PrintTests
                     4000 + I, "P4 Product " & I, "P4A" & I, If(I <= 4, 2 ^ (I - 1), 1))
         Next
         Db.Exec("INSERT INTO Stock (StoreCode, ProductCode, Stock) VALUES (4002, 4001, 7.5)")
-        AddIndent("Pending", 4002, 4001, 1, 2)
-        AddIndent("Processed", 4003, 4001, 2, 21)
-        AddIndent("Pending", 4999, 4001, 3, 1)
-        AddIndent("Pending", 4002, 4004, 4, 5)
-        AddIndent("Processed", 4003, 4004, 5, 6, 6)
+        Dim Day As New Date(2030, 4, 10)
+        AddLines(Db.AddIndent("Pending", 4002, 4001, Day, "P4", 1, Remarks:="p4 remark"), 1, 2)
+        AddLines(Db.AddIndent("Processed", 4003, 4001, Day, "P4", 2, Remarks:="p4 remark"), 1, 21)
+        AddLines(Db.AddIndent("Pending", 4999, 4001, Day, "P4", 3, Remarks:="p4 remark"), 1, 1)
+        AddLines(Db.AddIndent("Pending", 4002, 4004, Day, "P4", 4, Remarks:="p4 remark"), 1, 5)
+        AddLines(Db.AddIndent("Processed", 4003, 4004, Day, "P4", 5, Remarks:="p4 remark"), 6, 6)
     End Sub
 
-    ''' <summary>An indent of series P4 dated 2030-04-10 with lines of 6 ordered, 2 sent, MRP 10.</summary>
-    Private Shared Sub AddIndent(ByVal Kind As String, ByVal Store As Integer, ByVal Warehouse As Integer, ByVal Number As Integer, ByVal Lines As Integer, Optional ByVal FirstLine As Integer = 1)
-        Db.Exec("INSERT INTO " & Kind & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode, IndentType, Remarks) VALUES (@p0, '2030-04-10', 'P4', @p1, @p2, 'Manual', 'p4 remark')", Store, Number, Warehouse)
-        For I As Integer = FirstLine To Lines
-            Db.Exec("INSERT INTO " & Kind & "IndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity, MRP, Remarks) VALUES (@p0, '2030-04-10', 'P4', @p1, @p2, @p3, 6, 2, 10, @p4)",
-                    Store, Number, I, 4000 + I, If(I = 1, "ok", ""))
+    ''' <summary>Lines First to Last of an indent: line I asks product 4000 + I, 6 ordered, 2 sent, MRP 10 (line 1 remarked "ok").</summary>
+    Private Shared Sub AddLines(ByVal Indent As Indent, ByVal First As Integer, ByVal Last As Integer)
+        For I As Integer = First To Last
+            Indent.AddLine(I, 4000 + I, 6, 2, 10, If(I = 1, "ok", ""))
         Next
     End Sub
 

@@ -54,6 +54,17 @@ Public Module Db
              "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, 'Addr 1', 'City', '600001')", Code, Name, "S" & Code, RegionCode, TypeCode, ClusterCode, BrandCode, IsWarehouse, WarehouseCode)
     End Sub
 
+    ''' <summary>
+    ''' The header of an indent in Kind & "IndentHeader" (Kind Pending or Processed): a manual
+    ''' indent (type Manual, TransID 29), or with Auto an auto one (Auto, 35). AddLine adds its lines.
+    ''' </summary>
+    Public Function AddIndent(ByVal Kind As String, ByVal Store As Integer, ByVal Warehouse As Integer, ByVal IndentDate As Date, ByVal Series As String, ByVal Number As Integer,
+                              Optional ByVal Auto As Boolean = False, Optional ByVal Delivery As Date? = Nothing, Optional ByVal Remarks As String = "", Optional ByVal IndentTime As String = Nothing) As Indent
+        Exec("INSERT INTO " & Kind & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode, DeliveryDate, IndentType, Remarks, TransID, IndentTime) " &
+             "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)", Store, IndentDate, Series, Number, Warehouse, Delivery, If(Auto, "Auto", "Manual"), Remarks, If(Auto, 35, 29), IndentTime)
+        Return New Indent With {.Kind = Kind, .Store = Store, .IndentDate = IndentDate, .Series = Series, .Number = Number}
+    End Function
+
     Public Sub AddUser(ByVal Name As String, ByVal StoreCode As Integer, Optional ByVal Level As Integer = 0, Optional ByVal CanExport As Integer = 1)
         Exec("INSERT INTO Users VALUES (@p0, @p1, @p2, @p3)", Name, StoreCode, Level, CanExport)
     End Sub
@@ -72,6 +83,18 @@ Public Module Db
         End Try
     End Sub
 End Module
+
+''' <summary>An indent that Db.AddIndent made.</summary>
+Public Class Indent
+    Public Kind As String, Store As Integer, IndentDate As Date, Series As String, Number As Integer
+
+    ''' <summary>Line SNo of the indent, in Kind & "IndentDetails"; returns the indent for its next line.</summary>
+    Public Function AddLine(ByVal SNo As Integer, ByVal Product As Integer, ByVal Qty As Decimal, Optional ByVal Sent As Decimal = 0, Optional ByVal MRP As Decimal = 0, Optional ByVal Remarks As String = "", Optional ByVal Batch As Long? = Nothing) As Indent
+        Db.Exec("INSERT INTO " & Kind & "IndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity, MRP, Remarks, BatchID) " &
+                "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10)", Store, IndentDate, Series, Number, SNo, Product, Qty, Sent, MRP, Remarks, Batch)
+        Return Me
+    End Function
+End Class
 
 ''' <summary>A browser session on the web host that scripts/test.sh started.</summary>
 Public Class Browser
