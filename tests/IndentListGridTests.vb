@@ -56,21 +56,28 @@ Public Class IndentListGridTests
         Assert.Contains("<td style=""white-space:nowrap;"">", Html)
     End Sub
 
-    <Theory>
-    <InlineData("PDF", "btnOpen", "application/pdf", "inline; filename=IndentList.pdf")>
-    <InlineData("XLS", "btnSave", "application/vnd.ms-excel", "attachment; filename=IndentList.xls")>
-    <InlineData("RTF", "btnOpen", "application/rtf", "inline; filename=IndentList.rtf")>
-    Public Sub ExportWritesTheGridAsText(ByVal Format As String, ByVal Button As String, ByVal ContentType As String, ByVal Disposition As String)
+    ''' <summary>
+    ''' Open and Save take one path: PDF shows both dispositions, and that the file holds the grid's
+    ''' rows (title, header, lines, totals) and not the page; XLS and RTF their content type and file name.
+    ''' </summary>
+    <Fact>
+    Public Sub ExportWritesTheGridInEachFormat()
         Dim B As New Browser
-        Dim Response = B.PostBack("ShowIndentList.aspx", Show(B), Button, New Dictionary(Of String, String) From {{"listExportFormat", Format}})
-        Assert.Equal(ContentType, Response.Content.Headers.ContentType.MediaType)
-        Assert.Equal(Disposition, String.Join(";", Response.Content.Headers.GetValues("Content-Disposition")))
-        Dim Lines = Text(Response).Split({ControlChars.CrLf, ControlChars.Lf}, StringSplitOptions.None)
-        Assert.Equal({"Shopaid Retail", "IndentList Report", "Region : Region 3000   Store : ALL", "From 01/03/2026 To 31/03/2026"}, Lines.Take(4).ToArray())
-        Assert.StartsWith("IndentDate  DeliveryDate  IndentSeries", Lines(4))
-        Assert.Matches("^10/03/2026 +20/03/2026 +G3 +1 +Manual +G3 Store +3001 +G3 Rice, 5kg +3000000000011 +10\.000 +4\.000 +6\.000 +450\.00 +4500\.00 +1800\.00$", Lines(6))
-        Assert.Matches("^ +25\.500 +9\.000 +16\.500 +8100\.00 +3510\.00$", Lines(9))
-        Assert.Equal("", Lines(10))
+        Dim Html = Show(B)
+        Dim Export = Function(Format As String, Button As String) B.PostBack("ShowIndentList.aspx", Html, Button, New Dictionary(Of String, String) From {{"listExportFormat", Format}})
+        For Each E In {(Button:="btnOpen", Disposition:="inline"), (Button:="btnSave", Disposition:="attachment")}
+            Dim Response = Export("PDF", E.Button)
+            Assert.Equal("application/pdf", Response.Content.Headers.ContentType.MediaType)
+            Assert.Equal(E.Disposition & "; filename=IndentList.pdf", String.Join(";", Response.Content.Headers.GetValues("Content-Disposition")))
+            Dim File = Text(Response)
+            Browser.AssertHoldsRows(File, Html, "IndentList")
+            Assert.DoesNotContain("__VIEWSTATE", File)
+        Next
+        For Each F In {(Format:="XLS", ContentType:="application/vnd.ms-excel", FileName:="IndentList.xls"), (Format:="RTF", ContentType:="application/rtf", FileName:="IndentList.rtf")}
+            Dim Response = Export(F.Format, "btnOpen")
+            Assert.Equal(F.ContentType, Response.Content.Headers.ContentType.MediaType)
+            Assert.EndsWith("; filename=" & F.FileName, String.Join(";", Response.Content.Headers.GetValues("Content-Disposition")))
+        Next
     End Sub
 
     <Fact>

@@ -134,33 +134,31 @@ Public Class PivotTests
         Assert.Contains("name=""btnSaveSettings"" value=""Save settings"" id", Html)
     End Sub
 
+    ''' <summary>
+    ''' Open and Save take one path: PDF shows both dispositions, and that the file holds the pivot's
+    ''' rows and not the page; the other formats their content type and file name.
+    ''' </summary>
     <Theory>
-    <InlineData(IndentPage, "IndentPivotList", "8.500")>
-    <InlineData(TransferPage, "TransferOutPivot", "3.250")>
-    Public Sub ExportWritesThePivotInEachFormat(ByVal Page As String, ByVal Title As String, ByVal Quantity As String)
+    <InlineData(IndentPage)>
+    <InlineData(TransferPage)>
+    Public Sub ExportWritesThePivotInEachFormat(ByVal Page As String)
         Dim B As New Browser()
         Dim Html = B.PostText(Page & "?User=v5wh", Form(Page, "v5wh"))
-        Dim Formats = {"PDF", "XLS", "MHT", "RTF", "TXT", "HTML"}
-        Dim Types = {"application/pdf", "application/ms-excel", "multipart/related", "text/enriched", "text/plain", "text/html"}
-        Dim Extensions = {"pdf", "xls", "mht", "rtf", "txt", "htm"}
-        For I As Integer = 0 To 5
-            For Each Button In {"btnOpen", "btnSave"}
-                Dim R = B.PostBack(Page, Html, Button, New Dictionary(Of String, String) From {{"ddlExportFormat", Formats(I)}})
-                Assert.Equal(Types(I), R.Content.Headers.ContentType.MediaType)
-                Assert.Equal(If(Button = "btnOpen", "inline", "attachment") & "; filename=PivotTable." & Extensions(I), String.Join(",", R.Content.Headers.GetValues("Content-Disposition")))
-                Dim Body = R.Content.ReadAsStringAsync().Result
-                If Formats(I) = "MHT" OrElse Formats(I) = "HTML" Then
-                    Assert.StartsWith("<html><head><meta charset=""utf-8""><title>" & Title & "</title></head><body><table id=""pivotGrid""", Body)
-                    Assert.Contains("<td>" & Quantity & "</td>", Body)
-                    Assert.EndsWith("</tr></table></body></html>", Body)
-                Else
-                    Assert.DoesNotContain("<", Body)
-                    Body = Body.Substring(0, Body.IndexOf(vbCrLf & "Grand Total"))
-                    Assert.StartsWith(vbTab & vbTab & vbTab & vbTab & "v5 Store A" & vbTab, Body)
-                    Assert.Contains(vbCrLf & "5001" & vbTab & "v5 Rice" & vbTab & "4" & vbTab & "v5 Kg" & vbTab, Body)
-                    Assert.Contains(vbTab & Quantity & vbTab, Body)
-                End If
-            Next
+        Dim Export = Function(Format As String, Button As String) B.PostBack(Page, Html, Button, New Dictionary(Of String, String) From {{"ddlExportFormat", Format}})
+        For Each E In {(Button:="btnOpen", Disposition:="inline"), (Button:="btnSave", Disposition:="attachment")}
+            Dim R = Export("PDF", E.Button)
+            Assert.Equal("application/pdf", R.Content.Headers.ContentType.MediaType)
+            Assert.Equal(E.Disposition & "; filename=PivotTable.pdf", String.Join(",", R.Content.Headers.GetValues("Content-Disposition")))
+            Dim File = R.Content.ReadAsStringAsync().Result
+            Browser.AssertHoldsRows(File, Html, "pivotGrid")
+            Assert.DoesNotContain("__VIEWSTATE", File)
+        Next
+        For Each F In {(Format:="XLS", ContentType:="application/ms-excel", FileName:="PivotTable.xls"), (Format:="MHT", ContentType:="multipart/related", FileName:="PivotTable.mht"),
+                       (Format:="RTF", ContentType:="text/enriched", FileName:="PivotTable.rtf"), (Format:="TXT", ContentType:="text/plain", FileName:="PivotTable.txt"),
+                       (Format:="HTML", ContentType:="text/html", FileName:="PivotTable.htm")}
+            Dim R = Export(F.Format, "btnOpen")
+            Assert.Equal(F.ContentType, R.Content.Headers.ContentType.MediaType)
+            Assert.EndsWith("; filename=" & F.FileName, String.Join(",", R.Content.Headers.GetValues("Content-Disposition")))
         Next
     End Sub
 

@@ -130,6 +130,23 @@ Public Class Browser
         Return If(V.Success, HttpUtility.HtmlDecode(V.Groups(1).Value), "")
     End Function
 
+    ''' <summary>
+    ''' Asserts that an exported file holds each row of the page's table TableId, in order: the
+    ''' row's words, with any space, tab or line break between them.
+    ''' </summary>
+    Public Shared Sub AssertHoldsRows(ByVal File As String, ByVal Html As String, ByVal TableId As String)
+        Dim Table As String = Text.RegularExpressions.Regex.Match(Html, "<table[^>]*id=""" & TableId & """.*?</table>", Text.RegularExpressions.RegexOptions.Singleline).Value
+        Dim Rows = Text.RegularExpressions.Regex.Matches(Table, "<tr>(.*?)</tr>", Text.RegularExpressions.RegexOptions.Singleline)
+        Assert.NotEqual(0, Rows.Count)
+        Dim At As Integer = 0
+        For Each Row As Text.RegularExpressions.Match In Rows
+            Dim Words = Text.RegularExpressions.Regex.Split(HttpUtility.HtmlDecode(Text.RegularExpressions.Regex.Replace(Row.Groups(1).Value, "<[^>]*>", " ")).Trim(), "\s+")
+            Dim Found = Text.RegularExpressions.Regex.Match(File.Substring(At), String.Join("\s+", Words.Select(Function(W) Text.RegularExpressions.Regex.Escape(W))))
+            Assert.True(Found.Success, "Not in the file (from character " & At & "): " & String.Join(" ", Words))
+            At += Found.Index + Found.Length
+        Next
+    End Sub
+
     ''' <summary>Posts a page back to itself with its view state, pressing the named button.</summary>
     Public Function PostBack(ByVal Url As String, ByVal Html As String, ByVal Button As String, Optional ByVal Extra As IDictionary(Of String, String) = Nothing) As HttpResponseMessage
         Dim Fields As New Dictionary(Of String, String)
