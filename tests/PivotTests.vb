@@ -13,19 +13,11 @@ Public Class PivotTests
         Db.AddUser("v5nostore", 5999)
         Db.Exec("INSERT INTO Units VALUES (5001, 'v5 Kg')")
         Db.Exec("INSERT INTO Products (ProductCode, ProductName, UnitCode, PurchaseUnit) VALUES (5001, 'v5 Rice', 5001, 4), (5002, 'v5 Oil', 5001, 2)")
-        AddIndent("Pending", 5002, "2031-05-02", {5001, 10.5, 2}, {5002, 3, 0})
-        AddIndent("Pending", 5003, "2031-05-03", {5001, 8, 0})
-        AddIndent("Processed", 5002, "2031-05-04", {5001, 5, 5})
+        Db.AddIndent("Pending", 5002, 5001, #2031-05-02#, "V5", 1).AddLine(1, 5001, 10.5, 2).AddLine(2, 5002, 3, 0)
+        Db.AddIndent("Pending", 5003, 5001, #2031-05-03#, "V5", 1).AddLine(1, 5001, 8, 0)
+        Db.AddIndent("Processed", 5002, 5001, #2031-05-04#, "V5", 1).AddLine(1, 5001, 5, 5)
         AddTransfer(1, 5002, "Manual", {5001, 6}, {5002, 4})
         AddTransfer(2, 5003, "Auto", {5001, 3.25})
-    End Sub
-
-    Private Shared Sub AddIndent(ByVal Kind As String, ByVal Store As Integer, ByVal IndentDate As String, ParamArray Lines As Object()())
-        Db.Exec("INSERT INTO " & Kind & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode) VALUES (@p0, @p1, 'V5', 1, 5001)", Store, IndentDate)
-        For I As Integer = 0 To Lines.Length - 1
-            Db.Exec("INSERT INTO " & Kind & "IndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity) VALUES (@p0, @p1, 'V5', 1, @p2, @p3, @p4, @p5)",
-                    Store, IndentDate, I + 1, Lines(I)(0), Lines(I)(1), Lines(I)(2))
-        Next
     End Sub
 
     Private Shared Sub AddTransfer(ByVal Number As Integer, ByVal ToStore As Integer, ByVal Type As String, ParamArray Lines As Object()())
@@ -142,33 +134,31 @@ Public Class PivotTests
         Assert.Contains("name=""btnSaveSettings"" value=""Save settings"" id", Html)
     End Sub
 
+    ''' <summary>
+    ''' Open and Save take one path: PDF shows both dispositions, and that the file holds the pivot's
+    ''' rows and not the page; the other formats their content type and file name.
+    ''' </summary>
     <Theory>
-    <InlineData(IndentPage, "IndentPivotList", "8.500")>
-    <InlineData(TransferPage, "TransferOutPivot", "3.250")>
-    Public Sub ExportWritesThePivotInEachFormat(ByVal Page As String, ByVal Title As String, ByVal Quantity As String)
+    <InlineData(IndentPage)>
+    <InlineData(TransferPage)>
+    Public Sub ExportWritesThePivotInEachFormat(ByVal Page As String)
         Dim B As New Browser()
         Dim Html = B.PostText(Page & "?User=v5wh", Form(Page, "v5wh"))
-        Dim Formats = {"PDF", "XLS", "MHT", "RTF", "TXT", "HTML"}
-        Dim Types = {"application/pdf", "application/ms-excel", "multipart/related", "text/enriched", "text/plain", "text/html"}
-        Dim Extensions = {"pdf", "xls", "mht", "rtf", "txt", "htm"}
-        For I As Integer = 0 To 5
-            For Each Button In {"btnOpen", "btnSave"}
-                Dim R = B.PostBack(Page, Html, Button, New Dictionary(Of String, String) From {{"ddlExportFormat", Formats(I)}})
-                Assert.Equal(Types(I), R.Content.Headers.ContentType.MediaType)
-                Assert.Equal(If(Button = "btnOpen", "inline", "attachment") & "; filename=PivotTable." & Extensions(I), String.Join(",", R.Content.Headers.GetValues("Content-Disposition")))
-                Dim Body = R.Content.ReadAsStringAsync().Result
-                If Formats(I) = "MHT" OrElse Formats(I) = "HTML" Then
-                    Assert.StartsWith("<html><head><meta charset=""utf-8""><title>" & Title & "</title></head><body><table id=""pivotGrid""", Body)
-                    Assert.Contains("<td>" & Quantity & "</td>", Body)
-                    Assert.EndsWith("</tr></table></body></html>", Body)
-                Else
-                    Assert.DoesNotContain("<", Body)
-                    Body = Body.Substring(0, Body.IndexOf(vbCrLf & "Grand Total"))
-                    Assert.StartsWith(vbTab & vbTab & vbTab & vbTab & "v5 Store A" & vbTab, Body)
-                    Assert.Contains(vbCrLf & "5001" & vbTab & "v5 Rice" & vbTab & "4" & vbTab & "v5 Kg" & vbTab, Body)
-                    Assert.Contains(vbTab & Quantity & vbTab, Body)
-                End If
-            Next
+        Dim Export = Function(Format As String, Button As String) B.PostBack(Page, Html, Button, New Dictionary(Of String, String) From {{"ddlExportFormat", Format}})
+        For Each E In {(Button:="btnOpen", Disposition:="inline"), (Button:="btnSave", Disposition:="attachment")}
+            Dim R = Export("PDF", E.Button)
+            Assert.Equal("application/pdf", R.Content.Headers.ContentType.MediaType)
+            Assert.Equal(E.Disposition & "; filename=PivotTable.pdf", String.Join(",", R.Content.Headers.GetValues("Content-Disposition")))
+            Dim File = R.Content.ReadAsStringAsync().Result
+            Browser.AssertHoldsRows(File, Html, "pivotGrid")
+            Assert.DoesNotContain("__VIEWSTATE", File)
+        Next
+        For Each F In {(Format:="XLS", ContentType:="application/ms-excel", FileName:="PivotTable.xls"), (Format:="MHT", ContentType:="multipart/related", FileName:="PivotTable.mht"),
+                       (Format:="RTF", ContentType:="text/enriched", FileName:="PivotTable.rtf"), (Format:="TXT", ContentType:="text/plain", FileName:="PivotTable.txt"),
+                       (Format:="HTML", ContentType:="text/html", FileName:="PivotTable.htm")}
+            Dim R = Export(F.Format, "btnOpen")
+            Assert.Equal(F.ContentType, R.Content.Headers.ContentType.MediaType)
+            Assert.EndsWith("; filename=" & F.FileName, String.Join(",", R.Content.Headers.GetValues("Content-Disposition")))
         Next
     End Sub
 

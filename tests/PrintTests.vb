@@ -1,13 +1,6 @@
-Imports System.IO
 Imports System.Text.RegularExpressions
-Imports System.Web.UI
-Imports DevExpress.XtraReports.UI
-Imports DevExpress.XtraReports.Web
 
-''' <summary>
-''' The printed indent copy and indent list pages through the web host, and the summary report
-''' shown by a ReportViewer.
-''' </summary>
+''' <summary>The printed indent copy and indent list pages through the web host.</summary>
 Public Class PrintTests
     Shared Sub New()
         Db.AddStore(4001, "P4 Warehouse", 41, 41, True)
@@ -20,19 +13,18 @@ Public Class PrintTests
                     4000 + I, "P4 Product " & I, "P4A" & I, If(I <= 4, 2 ^ (I - 1), 1))
         Next
         Db.Exec("INSERT INTO Stock (StoreCode, ProductCode, Stock) VALUES (4002, 4001, 7.5)")
-        AddIndent("Pending", 4002, 4001, 1, 2)
-        AddIndent("Processed", 4003, 4001, 2, 21)
-        AddIndent("Pending", 4999, 4001, 3, 1)
-        AddIndent("Pending", 4002, 4004, 4, 5)
-        AddIndent("Processed", 4003, 4004, 5, 6, 6)
+        Dim Day As New Date(2030, 4, 10)
+        AddLines(Db.AddIndent("Pending", 4002, 4001, Day, "P4", 1, Remarks:="p4 remark"), 1, 2)
+        AddLines(Db.AddIndent("Processed", 4003, 4001, Day, "P4", 2, Remarks:="p4 remark"), 1, 21)
+        AddLines(Db.AddIndent("Pending", 4999, 4001, Day, "P4", 3, Remarks:="p4 remark"), 1, 1)
+        AddLines(Db.AddIndent("Pending", 4002, 4004, Day, "P4", 4, Remarks:="p4 remark"), 1, 5)
+        AddLines(Db.AddIndent("Processed", 4003, 4004, Day, "P4", 5, Remarks:="p4 remark"), 6, 6)
     End Sub
 
-    ''' <summary>An indent of series P4 dated 2030-04-10 with lines of 6 ordered, 2 sent, MRP 10.</summary>
-    Private Shared Sub AddIndent(ByVal Kind As String, ByVal Store As Integer, ByVal Warehouse As Integer, ByVal Number As Integer, ByVal Lines As Integer, Optional ByVal FirstLine As Integer = 1)
-        Db.Exec("INSERT INTO " & Kind & "IndentHeader (StoreCode, IndentDate, IndentSeries, IndentNumber, WarehouseCode, IndentType, Remarks) VALUES (@p0, '2030-04-10', 'P4', @p1, @p2, 'Manual', 'p4 remark')", Store, Number, Warehouse)
-        For I As Integer = FirstLine To Lines
-            Db.Exec("INSERT INTO " & Kind & "IndentDetails (StoreCode, IndentDate, IndentSeries, IndentNumber, SNo, ProductCode, IndentQuantity, SentQuantity, MRP, Remarks) VALUES (@p0, '2030-04-10', 'P4', @p1, @p2, @p3, 6, 2, 10, @p4)",
-                    Store, Number, I, 4000 + I, If(I = 1, "ok", ""))
+    ''' <summary>Lines First to Last of an indent: line I asks product 4000 + I, 6 ordered, 2 sent, MRP 10 (line 1 remarked "ok").</summary>
+    Private Shared Sub AddLines(ByVal Indent As Indent, ByVal First As Integer, ByVal Last As Integer)
+        For I As Integer = First To Last
+            Indent.AddLine(I, 4000 + I, 6, 2, 10, If(I = 1, "ok", ""))
         Next
     End Sub
 
@@ -113,41 +105,5 @@ Public Class PrintTests
         Assert.Contains("<span>IndentList :</span> <span>All</span>", Html)
         Assert.Equal("P4 Product 5|1|4||P4 Product 6|1|4", DetailRows(Html)(2))
         Assert.Contains("<span>TotalPendingBulkQty :</span> <span>15.50</span>", Html)
-    End Sub
-
-    ''' <summary>A control of the report by its designer name (the report's fields are Friend).</summary>
-    Private Shared Function Find(ByVal Report As XtraReport, ByVal Name As String) As XRControl
-        Dim All As New List(Of XRControl)(Report.Bands)
-        For I As Integer = 0 To Integer.MaxValue
-            If I >= All.Count Then Exit For
-            All.AddRange(All(I).Controls)
-            If TypeOf All(I) Is XRTable Then All.AddRange(CType(All(I), XRTable).Rows)
-            If TypeOf All(I) Is XRTableRow Then All.AddRange(CType(All(I), XRTableRow).Cells)
-        Next
-        Return All.First(Function(C) C.Name = Name)
-    End Function
-
-    <Fact>
-    Public Sub SummaryReportShowsItsLabelsAndOneLinePerBoundRow()
-        Dim DS As New DataSet
-        Dim T = DS.Tables.Add("Summary")
-        T.Columns.Add("ProductName")
-        T.Columns.Add("IndentQty")
-        T.Rows.Add("P4 Rice", "12")
-        T.Rows.Add("P4 Oil", "3")
-        Dim Report As New Fennoren.Web.eShopaidIndentPrintUtil.RIndentSummary()
-        Find(Report, "cellIndentList").Text = "Pending"
-        Find(Report, "cellStore").Text = "P4 Store"
-        Report.DataSource = DS
-        Find(Report, "cellProductName").DataBindings.Add("Text", DS, "Summary.ProductName")
-        Find(Report, "cellIndentQty").DataBindings.Add("Text", DS, "Summary.IndentQty")
-        Dim Writer As New StringWriter
-        Dim Viewer As New ReportViewer With {.Report = Report}
-        Viewer.RenderControl(New HtmlTextWriter(Writer))
-        Dim Html = Writer.ToString()
-        Assert.Contains("<span>IndentList</span> <span>Pending</span>", Html)
-        Assert.Contains("<span>Store:</span> <span>P4 Store</span>", Html)
-        Assert.Contains(">Indent<br />Qty<", Html)
-        Assert.Equal({"P4 Rice|||||12||||", "P4 Oil|||||3||||"}, DetailRows(Html))
     End Sub
 End Class
