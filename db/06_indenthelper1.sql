@@ -106,9 +106,11 @@ CREATE PROCEDURE ssp_IndentCopyDetail(IN gDate DATE, IN gSeries VARCHAR(10), IN 
 CREATE PROCEDURE ssp_IndentCopyProcessedDetail(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
   CALL IndentCopyDetail(0, gDate, gSeries, gNumber, SCode, RCode) //
 
-CREATE PROCEDURE IndentCopyDetail4Garments(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
+-- Garments, on screen and in print (2.): the lines with their batch.
+CREATE PROCEDURE IndentCopyGarments(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
-  SELECT p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.IndentQuantity * d.MRP AS GrossAmount
+  SELECT d.ProductCode, p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.SentQuantity AS Sent,
+         d.MRP, d.IndentQuantity * d.MRP AS Amount, d.IndentQuantity * d.MRP AS GrossAmount
   FROM IndentHeaders h JOIN Stores s ON s.StoreCode = h.StoreCode
   JOIN IndentDetails d ON d.IsPending = h.IsPending AND d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
     AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
@@ -119,30 +121,17 @@ BEGIN
 END //
 
 CREATE PROCEDURE ssp_IndentCopyDetail4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-  CALL IndentCopyDetail4Garments(1, gDate, gSeries, gNumber, SCode, RCode) //
+  CALL IndentCopyGarments(1, gDate, gSeries, gNumber, SCode, RCode) //
 
 CREATE PROCEDURE ssp_IndentCopyProcessedDetail4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-  CALL IndentCopyDetail4Garments(0, gDate, gSeries, gNumber, SCode, RCode) //
+  CALL IndentCopyGarments(0, gDate, gSeries, gNumber, SCode, RCode) //
 
 -- 2. Indent copy for print, garments.
-CREATE PROCEDURE IndentCopyDetailXML4Garments(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-BEGIN
-  SELECT d.ProductCode, p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.SentQuantity AS Sent,
-         d.MRP, d.IndentQuantity * d.MRP AS Amount
-  FROM IndentHeaders h JOIN Stores s ON s.StoreCode = h.StoreCode
-  JOIN IndentDetails d ON d.IsPending = h.IsPending AND d.StoreCode = h.StoreCode AND d.IndentDate = h.IndentDate
-    AND d.IndentSeries = h.IndentSeries AND d.IndentNumber = h.IndentNumber
-  JOIN Products p ON p.ProductCode = d.ProductCode LEFT JOIN BatchDetails b ON b.StoreCode = h.WarehouseCode AND b.BatchID = d.BatchID
-  WHERE h.IsPending = Pending AND h.StoreCode = SCode AND h.IndentDate = gDate AND h.IndentSeries = gSeries AND h.IndentNumber = gNumber
-    AND s.RegionCode = RCode
-  ORDER BY d.SNo;
-END //
-
 CREATE PROCEDURE ssp_IndentCopyDetailXML4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-  CALL IndentCopyDetailXML4Garments(1, gDate, gSeries, gNumber, SCode, RCode) //
+  CALL IndentCopyGarments(1, gDate, gSeries, gNumber, SCode, RCode) //
 
 CREATE PROCEDURE ssp_IndentCopyProcessedDetailXML4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
-  CALL IndentCopyDetailXML4Garments(0, gDate, gSeries, gNumber, SCode, RCode) //
+  CALL IndentCopyGarments(0, gDate, gSeries, gNumber, SCode, RCode) //
 
 -- 3. Pending POs of store SCode in region RCode.
 CREATE PROCEDURE ssp_GetPendingPOHeader(IN RCode INT, IN SCode INT)
