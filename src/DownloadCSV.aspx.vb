@@ -198,7 +198,9 @@ Partial Public Class DownloadCSV
                                 csv += Rdr.GetValue(index).ToString.Replace(",", ";") + ","c
                             End If
                         Else
-                            csv += Rdr.GetValue(index).ToString.Replace(",", ";") + ","c
+                            Dim Value As String = Rdr.GetValue(index).ToString.Replace(",", ";")
+                            If Value.IndexOfAny(New Char() {""""c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then Value = """" + Value.Replace("""", """""") + """"
+                            csv += Value + ","c
                         End If
                     Next
                     csv += vbCrLf

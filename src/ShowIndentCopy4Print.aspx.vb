@@ -102,6 +102,7 @@ Partial Public Class ShowIndentCopy4Print
             SR = New StringReader(IndDetail)
             DS = New DataSet("Products")
             DS.ReadXml(SR)
+            DS.Tables(0).TableName = "Products"
             PCount = DS.Tables(0).Rows.Count
             Pc = PCount Mod 20
 
@@ -165,7 +166,7 @@ Partial Public Class ShowIndentCopy4Print
             RIndent.cellRemarks.Text = ": " & (IndentHeaderNode.Attributes("Remarks").Value.ToString)
 
             RIndent.DataSource = DS
-            RIndent.DataMember = "Product"
+            RIndent.DataMember = "Products"
             RIndent.cellSNo.DataBindings.Add("Text", DS, "Products.Sno")
             RIndent.cellCode.DataBindings.Add("Text", DS, "Products.AlternateProductCodes")
             RIndent.cellItemDesc.DataBindings.Add("Text", DS, "Products.ProductName")

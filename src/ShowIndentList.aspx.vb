@@ -114,7 +114,7 @@ Public Class ShowIndentList
                 Me.ViewState("AllRegion") = Request.Form("AllRegion")
                 Me.ViewState("Status") = Request.Form("Status")
                 Me.ViewState("Type") = Request.Form("Type")
-                Me.ViewState("UserName") = Request.Form("UserName")
+                Me.ViewState("UserName") = Session("LoggedUser")
                 Me.ViewState("LoggedUser") = Request.Form("LoggedUser")
                 Me.ViewState("DateType") = Request.Form("DateType")
                 Me.ViewState("AllZones") = Request.Form("AllZones")
@@ -439,11 +439,11 @@ Public Class ShowIndentList
                 Cdn = "ReportName='Indent.IndentList' AND UserName = '" & Replace(UserName, "'", "''") & "'"
                 RS = New ReportSettings(Cdn, Con)
                 RS.Delete()
-                layout = CStr(Me.ViewState("InitialLayout"))
-                IndentList.LoadClientLayout(layout)
-                IndentList.DataBind()
             Catch ex1 As ReportSettingsNotFoundException
             End Try
+            layout = CStr(Me.ViewState("InitialLayout"))
+            IndentList.LoadClientLayout(layout)
+            IndentList.DataBind()
 
         Catch ex As Exception
             hdnMsg.Value = Helper.FormatErrorMessage(ex, ErrorMsgFormat.Html)

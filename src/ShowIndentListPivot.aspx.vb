@@ -31,7 +31,7 @@ Partial Public Class ShowIndentListPivot
                     ViewState("FromDate") = Request.Form("FromDate")
                     ViewState("ToDate") = Request.Form("ToDate")
                     ViewState("WareHouse") = Request.Form("WareHouse")
-                    ViewState("UserName") = Request.Form("UserName")
+                    ViewState("UserName") = Session("LoggedUser")
                     ViewState("Type") = Request.Form("Type")
                 End If
                 Dim FromDate As String = ViewState("FromDate")
@@ -78,6 +78,9 @@ Partial Public Class ShowIndentListPivot
                         pivotGrid.Fields("PendingQty").CellFormat.FormatString = Precision4Qty
                         pivotGrid.Fields("PendingBulkQty").CellFormat.FormatType = DevExpress.Utils.FormatType.Numeric
                         pivotGrid.Fields("PendingBulkQty").CellFormat.FormatString = Precision4Qty
+                        If Not IsCallback Then
+                            ViewState("InitialLayout") = pivotGrid.SaveLayoutToString()
+                        End If
                         Try
                             Cdn = "ReportName='indentpages.IndentPivotList' AND UserName = '" & Replace(UserName, "'", "''") & "'"
                             RS = New ReportSettings(Cdn, Con)
@@ -88,9 +91,6 @@ Partial Public Class ShowIndentListPivot
                     End If
                     pivotGrid.DataSource = DS
                     pivotGrid.DataBind()
-                    If Not IsPostBack And Not IsCallback Then
-                        ViewState("InitialLayout") = pivotGrid.SaveLayoutToString()
-                    End If
                 Else
                     pivotGrid.Visible = False
                     Rdnpl.Visible = False
@@ -138,7 +138,7 @@ Partial Public Class ShowIndentListPivot
                         FileName = "PivotTable.pdf"
                         ASPxPivotGridExporter1.ExportToPdf(ms)
                     Case 1
-                        ContentType = "application/ms-excel"
+                        ContentType = "application/vnd.ms-excel"
                         FileName = "PivotTable.xls"
                         ASPxPivotGridExporter1.ExportToXls(ms)
                     Case 2
@@ -146,7 +146,7 @@ Partial Public Class ShowIndentListPivot
                         FileName = "PivotTable.mht"
                         ASPxPivotGridExporter1.ExportToMht(ms, "utf-8", "IndentPivotList", True)
                     Case 3
-                        ContentType = "text/enriched"
+                        ContentType = "application/rtf"
                         FileName = "PivotTable.rtf"
                         ASPxPivotGridExporter1.ExportToRtf(ms)
                     Case 4
@@ -230,12 +230,12 @@ Partial Public Class ShowIndentListPivot
                 Cdn = "ReportName='indentpages.IndentPivotList' AND UserName = '" & Replace(UserName, "'", "''") & "'"
                 RS = New ReportSettings(Cdn, Con)
                 RS.Delete()
-                Dim initialLayout As String = ViewState("InitialLayout")
-                pivotGrid.LoadLayoutFromString(initialLayout)
-                pivotGrid.DataBind()
             Catch ex As ReportSettingsNotFoundException
 
             End Try
+            Dim initialLayout As String = ViewState("InitialLayout")
+            pivotGrid.LoadLayoutFromString(initialLayout)
+            pivotGrid.DataBind()
         Catch ex As Exception
             lblErrorMsg.InnerText = Helper.FormatErrorMessage(ex, ErrorMsgFormat.PlainText)
             pivotGrid.Visible = False

@@ -50,7 +50,7 @@ Public Class ShowTransferOutPivot
 
                 Me.ViewState("FromDate") = Request.Form("FromDate")
                 Me.ViewState("ToDate") = Request.Form("ToDate")
-                Me.ViewState("UserName") = Request.Form("UserName")
+                Me.ViewState("UserName") = Session("LoggedUser")
                 Me.ViewState("Type") = Request.Form("Type")
                 Me.ViewState("FromStoreCode") = Request.Form("FromStoreCode")
                 Me.ViewState("ToStoreCode") = Request.Form("ToStoreCode")
@@ -118,6 +118,10 @@ Public Class ShowTransferOutPivot
                     pivotGrid.Fields.Item("TfrOutQty").CellFormat.FormatString = Precision4Qty
                     pivotGrid.Fields.Item("TfrOutBulkQty").CellFormat.FormatType = DevExpress.Utils.FormatType.Numeric
                     pivotGrid.Fields.Item("TfrOutBulkQty").CellFormat.FormatString = Precision4Qty
+                    If Not IsCallback Then
+                        ' this is the first visit: the default layout, before a saved one is loaded
+                        Me.ViewState("InitialLayout") = pivotGrid.SaveLayoutToString
+                    End If
                     Try
                         Cdn = "ReportName='indentpages.TransferOutPivot' AND UserName = '" & Replace(UserName, "'", "''") & "'"
                         RS = New ReportSettings(Cdn, Con)
@@ -129,10 +133,6 @@ Public Class ShowTransferOutPivot
                 End If
                 pivotGrid.DataSource = DS
                 pivotGrid.DataBind()
-                If Not IsPostBack And Not IsCallback Then
-                    ' this is the first visit
-                    Me.ViewState("InitialLayout") = pivotGrid.SaveLayoutToString
-                End If
             Else
                 pivotGrid.Visible = False
                 Rdnpl.Visible = False
@@ -176,7 +176,7 @@ Public Class ShowTransferOutPivot
                         FileName = "PivotTable.pdf"
                         ASPxPivotGridExporter1.ExportToPdf(stream)
                     Case 1
-                        FileType = "application/ms-excel"
+                        FileType = "application/vnd.ms-excel"
                         FileName = "PivotTable.xls"
                         ASPxPivotGridExporter1.ExportToXls(stream)
                     Case 2
@@ -184,7 +184,7 @@ Public Class ShowTransferOutPivot
                         FileName = "PivotTable.mht"
                         ASPxPivotGridExporter1.ExportToMht(stream, "utf-8", "TransferOutPivot", True)
                     Case 3
-                        FileType = "text/enriched"
+                        FileType = "application/rtf"
                         FileName = "PivotTable.rtf"
                         ASPxPivotGridExporter1.ExportToRtf(stream)
                     Case 4
@@ -272,11 +272,11 @@ Public Class ShowTransferOutPivot
                 Cdn = "ReportName='indentpages.TransferOutPivot' AND UserName = '" & Replace(UserName, "'", "''") & "'"
                 RS = New ReportSettings(Cdn, Con)
                 RS.Delete()
-                Dim initialLayout As String = CStr(Me.ViewState("InitialLayout"))
-                pivotGrid.LoadLayoutFromString(initialLayout)
-                pivotGrid.DataBind()
             Catch ex As ReportSettingsNotFoundException
             End Try
+            Dim initialLayout As String = CStr(Me.ViewState("InitialLayout"))
+            pivotGrid.LoadLayoutFromString(initialLayout)
+            pivotGrid.DataBind()
         Catch ex As Exception
             lblErrorMsg.InnerText = Helper.FormatErrorMessage(ex, ErrorMsgFormat.Html)
             pivotGrid.Visible = False

@@ -139,7 +139,7 @@ Namespace DevExpress.XtraReports.UI
         Public Property PageWidth As Integer
         Public Property PaperKind As System.Drawing.Printing.PaperKind
         Public Property Version As String
-        ''' <summary>A DataSet; DataMember names its table, else the first table is the report's.</summary>
+        ''' <summary>A DataSet; DataMember names its table (none when the DataSet lacks it), else the first table is the report's.</summary>
         Public Property DataSource As Object
         Public Property DataMember As String
 
@@ -184,11 +184,11 @@ Namespace DevExpress.XtraReports.Web
             Next
         End Sub
 
-        ''' <summary>The DataMember table of the report's DataSet, else its first table.</summary>
+        ''' <summary>The DataMember table of the report's DataSet (Nothing when it has none of that name), else its first table.</summary>
         Private Function ReportTable() As DataTable
             Dim DS As DataSet = TryCast(Report.DataSource, DataSet)
             If DS Is Nothing OrElse DS.Tables.Count = 0 Then Return Nothing
-            If Not String.IsNullOrEmpty(Report.DataMember) AndAlso DS.Tables.Contains(Report.DataMember) Then Return DS.Tables(Report.DataMember)
+            If Not String.IsNullOrEmpty(Report.DataMember) Then Return If(DS.Tables.Contains(Report.DataMember), DS.Tables(Report.DataMember), Nothing)
             Return DS.Tables(0)
         End Function
 
@@ -241,7 +241,7 @@ Namespace DevExpress.XtraReports.Web
 
         ''' <summary>
         ''' The control's Text, or in the detail band the value its "Text" binding reads from the
-        ''' row: the binding's "Table.Column" table when the DataSet has it, else the report's table.
+        ''' row: the binding's "Table.Column" table (empty when the DataSet lacks it), else the report's table.
         ''' </summary>
         Private Sub WriteText(ByVal Writer As HtmlTextWriter, ByVal Control As UI.XRControl, ByVal RowIndex As Integer)
             Dim Text As String = Control.Text
@@ -252,7 +252,7 @@ Namespace DevExpress.XtraReports.Web
                 Dim Column As String = Member.Substring(Dot + 1)
                 Dim Source As DataTable = ReportTable()
                 Dim DS As DataSet = TryCast(Binding.DataSource, DataSet)
-                If Dot > 0 AndAlso DS IsNot Nothing AndAlso DS.Tables.Contains(Member.Substring(0, Dot)) Then Source = DS.Tables(Member.Substring(0, Dot))
+                If Dot > 0 AndAlso DS IsNot Nothing Then Source = If(DS.Tables.Contains(Member.Substring(0, Dot)), DS.Tables(Member.Substring(0, Dot)), Nothing)
                 Text = ""
                 If Source IsNot Nothing AndAlso RowIndex < Source.Rows.Count AndAlso Source.Columns.Contains(Column) Then
                     Text = Convert.ToString(Source.Rows(RowIndex)(Column))

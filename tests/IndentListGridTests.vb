@@ -9,6 +9,7 @@ Public Class IndentListGridTests
         Db.AddStore(3002, "G3 Other", 3000, 3000, False, 3000)
         Db.AddStore(3003, "G3 Far", 3000, 3000, False, 0)
         Db.AddUser("g3user", 3001)
+        Db.AddUser("g3layout", 3001)
         Db.Exec("INSERT INTO WebSettings VALUES ('GridTitleAlignment', 3001, '0')")
         Db.Exec("INSERT INTO Products (ProductCode, ProductName, EANCode, MRP) VALUES (3001, 'G3 Rice, 5kg', '3000000000011', 450), (3002, 'G3 Oil', '3000000000028', 180)")
         Db.AddIndent("Processed", 3001, 3000, #2026-03-05#, "G3", 9, Delivery:=#2026-03-06#).AddLine(1, 3001, 3, 3, 450)
@@ -24,7 +25,9 @@ Public Class IndentListGridTests
             {"UserName", "g3user"}, {"LoggedUser", "3001"}, {"DateType", DateType}, {"AllTypes", "true"}, {"AllClusters", "true"}, {"AllBrands", "true"}}
     End Function
 
+    ''' <summary>The grid for user g3layout, signed in; the form names g3user.</summary>
     Private Shared Function Show(ByVal B As Browser) As String
+        B.Get("IndentList.aspx?User=g3layout")
         Return B.PostText("ShowIndentList.aspx", Form())
     End Function
 
@@ -82,7 +85,7 @@ Public Class IndentListGridTests
 
     <Fact>
     Public Sub LayoutIsSavedAppliedOnNextShowAndCleared()
-        Const Saved As String = "SELECT Settings FROM ReportSettings WHERE ReportName = 'Indent.IndentList' AND UserName = 'g3user'"
+        Const Saved As String = "SELECT Settings FROM ReportSettings WHERE ReportName = 'Indent.IndentList' AND UserName = 'g3layout'"
         Dim Sort As New Dictionary(Of String, String) From {{"__EVENTTARGET", "IndentList"}, {"__EVENTARGUMENT", "ProductName"}}
         Dim B As New Browser
         Dim Sorted = Text(B.PostBack("ShowIndentList.aspx", Show(B), Nothing, Sort))
@@ -96,7 +99,7 @@ Public Class IndentListGridTests
         Dim Descending = Text(B.PostBack("ShowIndentList.aspx", Again, Nothing, Sort))
         B.PostBack("ShowIndentList.aspx", Descending, "btnSaveSettings")
         Assert.Equal("Sort=ProductName DESC", Db.Scalar(Saved))
-        Assert.Equal(1L, Db.Scalar("SELECT COUNT(*) FROM ReportSettings WHERE UserName = 'g3user'"))
+        Assert.Equal(1L, Db.Scalar("SELECT COUNT(*) FROM ReportSettings WHERE UserName = 'g3layout'"))
 
         Dim Cleared = Text(B.PostBack("ShowIndentList.aspx", Descending, "btnClear"))
         Assert.Null(Db.Scalar(Saved))

@@ -11,6 +11,8 @@ Public Class PivotTests
         Db.AddUser("v5wh", 5001)
         Db.AddUser("v5noexport", 5001, 0, 0)
         Db.AddUser("v5nostore", 5999)
+        Db.AddUser("v5layout1", 5001)
+        Db.AddUser("v5layout2", 5001)
         Db.Exec("INSERT INTO Units VALUES (5001, 'v5 Kg')")
         Db.Exec("INSERT INTO Products (ProductCode, ProductName, UnitCode, PurchaseUnit) VALUES (5001, 'v5 Rice', 5001, 4), (5002, 'v5 Oil', 5001, 2)")
         Db.AddIndent("Pending", 5002, 5001, #2031-05-02#, "V5", 1).AddLine(1, 5001, 10.5, 2).AddLine(2, 5002, 3, 0)
@@ -123,11 +125,13 @@ Public Class PivotTests
         Assert.Equal("10.000|3.500|10.000|3.500|", Cells(Html, "Grand Total"))
     End Sub
 
+    ''' <summary>The signed-in user's right decides, whatever name the form carries.</summary>
     <Theory>
-    <InlineData("v5noexport", True)>
-    <InlineData("v5wh", False)>
-    Public Sub TransferExportNeedsTheExportRight(ByVal User As String, ByVal Disabled As Boolean)
-        Dim Html = New Browser().PostText(TransferPage & "?User=" & User, TransferForm("All", "", "true", User))
+    <InlineData("v5noexport", "v5noexport", True)>
+    <InlineData("v5noexport", "v5wh", True)>
+    <InlineData("v5wh", "v5noexport", False)>
+    Public Sub TransferExportNeedsTheExportRight(ByVal User As String, ByVal FormUser As String, ByVal Disabled As Boolean)
+        Dim Html = New Browser().PostText(TransferPage & "?User=" & User, TransferForm("All", "", "true", FormUser))
         Assert.Contains("v5 Rice", Html)
         Assert.Equal(Disabled, Html.Contains("name=""btnSave"" value=""Save"" disabled=""disabled"""))
         Assert.Equal(Disabled, Html.Contains("name=""btnOpen"" value=""Open"" disabled=""disabled"""))
@@ -153,8 +157,8 @@ Public Class PivotTests
             Browser.AssertHoldsRows(File, Html, "pivotGrid")
             Assert.DoesNotContain("__VIEWSTATE", File)
         Next
-        For Each F In {(Format:="XLS", ContentType:="application/ms-excel", FileName:="PivotTable.xls"), (Format:="MHT", ContentType:="multipart/related", FileName:="PivotTable.mht"),
-                       (Format:="RTF", ContentType:="text/enriched", FileName:="PivotTable.rtf"), (Format:="TXT", ContentType:="text/plain", FileName:="PivotTable.txt"),
+        For Each F In {(Format:="XLS", ContentType:="application/vnd.ms-excel", FileName:="PivotTable.xls"), (Format:="MHT", ContentType:="multipart/related", FileName:="PivotTable.mht"),
+                       (Format:="RTF", ContentType:="application/rtf", FileName:="PivotTable.rtf"), (Format:="TXT", ContentType:="text/plain", FileName:="PivotTable.txt"),
                        (Format:="HTML", ContentType:="text/html", FileName:="PivotTable.htm")}
             Dim R = Export(F.Format, "btnOpen")
             Assert.Equal(F.ContentType, R.Content.Headers.ContentType.MediaType)
@@ -162,13 +166,14 @@ Public Class PivotTests
         Next
     End Sub
 
+    ''' <summary>The layout is the signed-in user's, whatever name the form carries.</summary>
     <Theory>
     <InlineData(IndentPage, "indentpages.IndentPivotList", "v5layout1", 4)>
     <InlineData(TransferPage, "indentpages.TransferOutPivot", "v5layout2", 2)>
     Public Sub LayoutIsSavedAppliedAndCleared(ByVal Page As String, ByVal ReportName As String, ByVal User As String, ByVal Span As Integer)
         Dim B As New Browser()
         Dim Count = Function() CInt(Db.Scalar("SELECT COUNT(*) FROM ReportSettings WHERE ReportName = @p0 AND UserName = @p1", ReportName, User))
-        Dim Html = B.PostText(Page & "?User=v5wh", Form(Page, User))
+        Dim Html = B.PostText(Page & "?User=" & User, Form(Page, "v5wh"))
         Assert.Contains(ColumnHeader("v5 Store A", Span), Html)
         ' Saved twice: one row, holding each field's area and place.
         B.PostBack(Page, Html, "btnSaveSettings")
@@ -181,13 +186,14 @@ Public Class PivotTests
 
         ' A layout putting the store among the rows is applied on the next Show.
         Db.Exec("UPDATE ReportSettings SET Settings = @p0 WHERE ReportName = @p1 AND UserName = @p2", Layout.Replace("StoreName=ColumnArea,0", "StoreName=RowArea,9"), ReportName, User)
-        Html = B.PostText(Page, Form(Page, User))
+        Html = B.PostText(Page, Form(Page, "v5wh"))
         Assert.Contains("<th>StoreName</th>", Html)
         Assert.DoesNotContain(ColumnHeader("v5 Store A", Span), Html)
 
-        ' Clear deletes the row; the next Show has the first layout again.
-        B.PostBack(Page, Html, "btnClear")
+        ' Clear deletes the row and shows the default layout, as does the next Show.
+        Html = B.PostBack(Page, Html, "btnClear").Content.ReadAsStringAsync().Result
         Assert.Equal(0, Count())
-        Assert.Contains(ColumnHeader("v5 Store A", Span), B.PostText(Page, Form(Page, User)))
+        Assert.Contains(ColumnHeader("v5 Store A", Span), Html)
+        Assert.Contains(ColumnHeader("v5 Store A", Span), B.PostText(Page, Form(Page, "v5wh")))
     End Sub
 End Class
