@@ -22,7 +22,7 @@ Partial Public Class IndentHelper
     ''' Builds the XML for one product at one store and returns it as a string. StoreCode must
     ''' be text that CInt can convert, or the Store lookup throws before any query runs. This
     ''' must run inside a web request, because the cost and quantity precisions are read through
-    ''' HttpContext.Current.Session. Only the two ssp_GetWHStock commands are given Trans.
+    ''' HttpContext.Current.Session. Every query runs in Trans.
     ''' </summary>
     Public Shared Function GetBatchXML4PO(ByVal Con As DbConnection, ByVal Trans As DbTransaction, ByVal P As Product, ByVal StoreCode As String) As String
 
@@ -39,7 +39,7 @@ Partial Public Class IndentHelper
         Try
             ' CInt throws on non-numeric text. A StoreCode of "12" gives the filter
             ' StoreCode=12.
-            S = New Store("StoreCode=" & CInt(StoreCode), Con)
+            S = New Store("StoreCode=" & CInt(StoreCode), Con, Trans, False, Shopaid.DBRowLockType.NoLock, False, Nothing)
             PrecisionFmt = S.Precision
             ' Only MRP uses the store's own precision. The result is a pattern for VB's Format
             ' function; if the pattern were "0.00", a value of 12.5 would be written as
@@ -48,13 +48,14 @@ Partial Public Class IndentHelper
             ' Cost and quantity precision come from the web settings of the session's
             ' UserStore, not from StoreCode, so they can differ from the store whose data is
             ' read. Prec4Cost formats PurchasePrice, SalePrice, SalesPrice and ItemCost.
-            Prec4Cost = Helper.GetPrecision4FormatFnc(Helper.GetWebSettingsOptionValue("Precision4Cost", HttpContext.Current.Session("UserStore"), Con))
+            Prec4Cost = Helper.GetPrecision4FormatFnc(Helper.GetWebSettingsOptionValue("Precision4Cost", HttpContext.Current.Session("UserStore"), Con, Trans))
             ' Prec4Quantity formats the stock and quantity columns, such as Stock,
             ' CurMonthQty, PrevMonthQty, MinStock and MaxStock.
-            Prec4Quantity = Helper.GetPrecision4FormatFnc(Helper.GetWebSettingsOptionValue("Precision4Quantity", HttpContext.Current.Session("UserStore"), Con))
+            Prec4Quantity = Helper.GetPrecision4FormatFnc(Helper.GetWebSettingsOptionValue("Precision4Quantity", HttpContext.Current.Session("UserStore"), Con, Trans))
             Comm = Factory.CreateCommand(Con)
             With Comm
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.StoredProcedure
                 .CommandText = "ssp_Batch4Invoice"
                 .Parameters.Add(Factory.CreateParameter(Con, "pcode", P.ProductCode))
@@ -218,6 +219,7 @@ Partial Public Class IndentHelper
                 Comm = Factory.CreateCommand(Con)
                 With Comm
                     .Connection = Con
+                    .Transaction = Trans
                     .CommandType = CommandType.StoredProcedure
                     .CommandText = "ssp_SelectProductSpecific"
                     .Parameters.Add(Factory.CreateParameter(Con, "PCode", P.ProductCode))
@@ -398,6 +400,7 @@ Partial Public Class IndentHelper
                 Comm = Factory.CreateCommand(Con)
                 With Comm
                     .Connection = Con
+                    .Transaction = Trans
                     .CommandType = CommandType.StoredProcedure
                     .CommandText = "ssp_SelectProductSpecific"
                     .Parameters.Add(Factory.CreateParameter(Con, "PCode", P.ProductCode))

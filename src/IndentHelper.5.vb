@@ -62,6 +62,7 @@ Partial Public Class IndentHelper
             Cmd = Factory.CreateCommand(Con)
             With Cmd
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.Text
                 .CommandText = "SELECT ProductCode FROM Products WHERE EANCode=@EANCode"
                 Dim PrmEAN As DbParameter = .CreateParameter()
@@ -103,6 +104,7 @@ Partial Public Class IndentHelper
             Cmd = Factory.CreateCommand(Con)
             With Cmd
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.Text
                 .CommandText = "SELECT ProductCode FROM Batches WHERE AlphaBatchID=@AlphaBatchID AND StoreCode=" & StoreCode
                 Dim PrmBatch As DbParameter = .CreateParameter()
@@ -145,6 +147,7 @@ Partial Public Class IndentHelper
             Cmd = Factory.CreateCommand(Con)
             With Cmd
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.Text
                 .CommandText = "SELECT ProductCode FROM Batches WHERE BatchID=" & BatchID & " AND StoreCode=" & StoreCode
                 DR = .ExecuteReader()

@@ -357,6 +357,7 @@ Partial Public Class IndentHelper
             cmd = Factory.CreateCommand(Con)
             With cmd
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.Text
                 ' NOLOCK lets this read see uncommitted product rows.
                 Sql = "SELECT ProductCode,ISNULL(IsActive,0) As IsActive,ISNULL(IsBillable,0) As IsBillable,ISNULL(AllowDirectinward,0) As AllowDirectinward FROM Products WITH(NOLOCK) WHERE AlternateProductCodes=@AltProdCode"

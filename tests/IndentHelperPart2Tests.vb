@@ -153,6 +153,20 @@ Public Class IndentHelperPart2Tests
     End Sub
 
     <Fact>
+    Public Sub LookupsAndBatchXml4PORunInTheCallersTransaction()
+        ' Without IgnoreCommandTransaction a command left out of the connection's transaction throws.
+        Dim B As New MySqlConnector.MySqlConnectionStringBuilder(Fennoren.Web.Help.Helper.GetConnection().ConnectionString) With {.IgnoreCommandTransaction = False}
+        Using C As New MySqlConnector.MySqlConnection(B.ConnectionString)
+            C.Open()
+            Dim P = {New Product("ProductCode=7101", C), New Product("ProductCode=7104", C)}
+            Dim T = C.BeginTransaction()
+            Assert.Equal({7101, 7101, 7101}, {IndentHelper.GetProductCode4EANCode("H7EAN1", C, T), IndentHelper.GetProductCode4AlphaBatchID("H7B1", 7002, C, T), IndentHelper.GetProductCode4BatchID(7002, 7002, C, T)})
+            Assert.Equal(2, IndentHelper.GetProductCode4AlternateCode("H7TEE", C, T).Tables(0).Rows.Count)
+            Db.InRequest(7002, Sub() Assert.Equal("Batches,Products", String.Join(",", P.Select(Function(X) Doc(IndentHelper.GetBatchXML4PO(C, T, X, "7002")).DocumentElement.Name))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UnitsOfAProduct()
         Using C = Db.Open()
             Assert.Equal({10.0, 0.0}, {IndentHelper.GetMaxUOMQty(7101, C), IndentHelper.GetMaxUOMQty(7103, C)})
