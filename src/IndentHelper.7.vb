@@ -277,49 +277,49 @@ Partial Public Class IndentHelper
                 'Color
                 If ds.Tables(0).Rows.Count > 0 Then
                     For Each row In ds.Tables(0).Rows
-                        AttrXMLString &= "<Color Code='" & row("ColorCode") & "'  Name = '" & row("ColorName") & "'/>"
+                        AttrXMLString &= "<Color Code='" & System.Security.SecurityElement.Escape(row("ColorCode").ToString) & "'  Name = '" & System.Security.SecurityElement.Escape(row("ColorName").ToString) & "'/>"
                     Next
                 End If
 
                 'Size
                 If ds.Tables(1).Rows.Count > 0 Then
                     For Each row In ds.Tables(1).Rows
-                        AttrXMLString &= "<Size Code='" & row("SizeCode") & "'  Name = '" & row("SizeName") & "'/>"
+                        AttrXMLString &= "<Size Code='" & System.Security.SecurityElement.Escape(row("SizeCode").ToString) & "'  Name = '" & System.Security.SecurityElement.Escape(row("SizeName").ToString) & "'/>"
                     Next
                 End If
 
                 'AgeGroup
                 If ds.Tables(2).Rows.Count > 0 Then
                     For Each row In ds.Tables(2).Rows
-                        AttrXMLString &= "<AgeGroup Code='" & row("AgeGroupCode") & "'  Name = '" & row("AgeGroupName") & "'/>"
+                        AttrXMLString &= "<AgeGroup Code='" & System.Security.SecurityElement.Escape(row("AgeGroupCode").ToString) & "'  Name = '" & System.Security.SecurityElement.Escape(row("AgeGroupName").ToString) & "'/>"
                     Next
                 End If
 
                 'Gender
                 If ds.Tables(3).Rows.Count > 0 Then
                     For Each row In ds.Tables(3).Rows
-                        AttrXMLString &= "<Gender Code='" & row("GenderCode") & "'  Name = '" & row("GenderName") & "'/>"
+                        AttrXMLString &= "<Gender Code='" & System.Security.SecurityElement.Escape(row("GenderCode").ToString) & "'  Name = '" & System.Security.SecurityElement.Escape(row("GenderName").ToString) & "'/>"
                     Next
                 End If
 
                 'GarmentType
                 If ds.Tables(4).Rows.Count > 0 Then
                     For Each row In ds.Tables(4).Rows
-                        AttrXMLString &= "<GarmentType Code='" & row("GarmentTypeCode") & "'  Name = '" & row("GarmentTypeName") & "'/>"
+                        AttrXMLString &= "<GarmentType Code='" & System.Security.SecurityElement.Escape(row("GarmentTypeCode").ToString) & "'  Name = '" & System.Security.SecurityElement.Escape(row("GarmentTypeName").ToString) & "'/>"
                     Next
                 End If
 
                 'Season
                 If ds.Tables(5).Rows.Count > 0 Then
                     For Each row In ds.Tables(5).Rows
-                        AttrXMLString &= "<Season Code='" & row("SeasonCode") & "'  Name = '" & row("SeasonName") & "'/>"
+                        AttrXMLString &= "<Season Code='" & System.Security.SecurityElement.Escape(row("SeasonCode").ToString) & "'  Name = '" & System.Security.SecurityElement.Escape(row("SeasonName").ToString) & "'/>"
                     Next
                 End If
 
                 'Shape
                 If ds.Tables(6).Rows.Count > 0 Then
                     For Each row In ds.Tables(6).Rows
-                        AttrXMLString &= "<Shape Code='" & row("ShapeCode") & "'  Name = '" & row("ShapeName") & "'/>"
+                        AttrXMLString &= "<Shape Code='" & System.Security.SecurityElement.Escape(row("ShapeCode").ToString) & "'  Name = '" & System.Security.SecurityElement.Escape(row("ShapeName").ToString) & "'/>"
                     Next
                 End If
 

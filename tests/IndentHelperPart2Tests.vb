@@ -16,7 +16,7 @@ Public Class IndentHelperPart2Tests
             "INSERT INTO Units VALUES (7001, 'H7 Kg'); INSERT INTO UOM VALUES (7001, 'H7 Box', 'BX');" &
             "INSERT INTO Taxes (TaxCode, Description, CentralSalesTax, LocalSalesTax, TaxonMRP, MRPInclusive, EffectiveTaxPercentage, StateCode) VALUES " &
             "(7001, 'H7 VAT 5', 2, 5, 4, 1, 5.5, 7033), (7002, NULL, NULL, 12.5, NULL, NULL, NULL, NULL);" &
-            "INSERT INTO ProductAttributes VALUES ('Color', 'H7R', 'H7 Red'), ('Size', 'H7S', 'H7 Small'), ('Size', 'H7M', 'H7 Medium'), ('Shape', 'H7V', 'H7 Vee');" &
+            "INSERT INTO ProductAttributes VALUES ('Color', 'H7R', 'H7 Red'), ('Size', 'H7S', 'H7 Small'), ('Size', 'H7M', 'H7 Medium'), ('Shape', 'H7V', 'H7 V''s & Co');" &
             "INSERT INTO IndentProductGroup VALUES (7001, 'H7 Group')")
         ' 7101 is short of stock, 7102 too but its pending indent covers it, 7104 has no batches.
         Db.Exec("INSERT INTO Products (ProductCode, ProductName, AlternateProductCodes, EANCode, UnitCode, PurchaseUnit, MRP, PurchasePrice, " &
@@ -132,7 +132,8 @@ Public Class IndentHelperPart2Tests
         Dim D = Doc(Parts(0))
         Assert.Equal("7106,7107", String.Join(",", D.SelectNodes("/Batches4AltCode/Batch").Cast(Of XmlElement).Select(Function(E) E.GetAttribute("ProductCode"))))
         Assert.Equal("20.00|H7 Supplier|USD|INR|H7 Red|H7S|H7ST|02/04/2024", String.Join("|", {"Margin", "SupplierName", "SupCurrency", "StoreCurrency", "Color", "SizeCode", "StyleCode", "LastReceiveDate"}.Select(Function(N) Attr(D, "/Batches4AltCode/Batch[1]", N))))
-        Assert.Equal("<ProductAttributes><Color Code='H7R'  Name = 'H7 Red'/><Size Code='H7M'  Name = 'H7 Medium'/><Size Code='H7S'  Name = 'H7 Small'/><Shape Code='H7V'  Name = 'H7 Vee'/></ProductAttributes>", Parts(1))
+        Assert.Equal("<ProductAttributes><Color Code='H7R'  Name = 'H7 Red'/><Size Code='H7M'  Name = 'H7 Medium'/><Size Code='H7S'  Name = 'H7 Small'/><Shape Code='H7V'  Name = 'H7 V&apos;s &amp; Co'/></ProductAttributes>", Parts(1))
+        Assert.Equal("H7 V's & Co", Attr(Doc(Parts(1)), "//Shape", "Name"))
         Assert.Null(InStore(7002, Function(C) IndentHelper.GetBatchAlternateCodeWiseXML4Invoice(C, "H7NONE", 7002)))
     End Sub
 
