@@ -253,6 +253,7 @@ Partial Public Class IndentHelper
 
                 'Get Attributes
 
+                Cmd.Dispose()
                 Cmd = Factory.CreateCommand(Con)
                 With Cmd
                     .Connection = Con
@@ -413,7 +414,7 @@ Partial Public Class IndentHelper
             Throw ex
         Finally
             If Not Cmd Is Nothing Then Cmd.Dispose()
-            dr.Close()
+            If Not dr Is Nothing Then dr.Close()
         End Try
     End Function
 
