@@ -240,6 +240,9 @@ Partial Public Class IndentHelper
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If Cmd IsNot Nothing Then Cmd.Dispose()
+            If DA IsNot Nothing Then DA.Dispose()
         End Try
     End Function
 
