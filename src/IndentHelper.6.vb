@@ -23,6 +23,7 @@ Partial Public Class IndentHelper
             Cmd = Factory.CreateCommand(Con)
             With Cmd
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.StoredProcedure
                 .CommandText = "ssp_GetTaxes"
             End With
@@ -95,6 +96,7 @@ Partial Public Class IndentHelper
 
             With Cmd
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.StoredProcedure
                 .CommandText = "ssp_GetStateSpecificTaxes"
                 .Parameters.Add(sParameter)
@@ -347,6 +349,7 @@ Partial Public Class IndentHelper
             cmd = Factory.CreateCommand(Con)
             With cmd
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.StoredProcedure
                 .CommandText = "ssp_GetProductCode"
                 .Parameters.Add(Factory.CreateParameter(Con, "Code", Code))
@@ -404,6 +407,7 @@ Partial Public Class IndentHelper
             Cmd = Factory.CreateCommand(Con)
             With Cmd
                 .Connection = Con
+                .Transaction = Trans
                 .CommandType = CommandType.StoredProcedure
                 .CommandText = "ssp_GetExciseDuty"
             End With

@@ -163,6 +163,9 @@ Public Class IndentHelperPart2Tests
             Dim T = C.BeginTransaction()
             Assert.Equal({7101, 7101, 7101}, {IndentHelper.GetProductCode4EANCode("H7EAN1", C, T), IndentHelper.GetProductCode4AlphaBatchID("H7B1", 7002, C, T), IndentHelper.GetProductCode4BatchID(7002, 7002, C, T)})
             Assert.Equal(2, IndentHelper.GetProductCode4AlternateCode("H7TEE", C, T).Tables(0).Rows.Count)
+            Assert.Equal(7101, IndentHelper.GetProductCode("H7EAN1", 7002, 1, C, T))
+            Assert.Equal({"Taxes", "Taxes"}, {Doc(IndentHelper.GetTaxXML(C, T)).DocumentElement.Name, Doc(IndentHelper.GetStateSpecificTaxXML(7033, C, T)).DocumentElement.Name})
+            IndentHelper.GetExciseDutyXML(C, T)
             Db.InRequest(7002, Sub() Assert.Equal("Batches,Products", String.Join(",", P.Select(Function(X) Doc(IndentHelper.GetBatchXML4PO(C, T, X, "7002")).DocumentElement.Name))))
         End Using
     End Sub
