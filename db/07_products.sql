@@ -1,4 +1,4 @@
--- IndentHelper part 2: the product masters (manufacturers, brands, categories, suppliers, taxes,
+-- IndentHelper library: the product masters (manufacturers, brands, categories, suppliers, taxes,
 -- excise duties, units of measure, garment attributes), each store's stock of a product, its
 -- batches, and the procedures that read them.
 CREATE TABLE IF NOT EXISTS Manufacturers (ManufacturerCode INT PRIMARY KEY, ManufacturerName VARCHAR(50) NOT NULL);

@@ -2,8 +2,8 @@ Imports System.Data.Common
 Imports System.Xml
 Imports Fennoren.Web.eShopaidIndentPrintUtil
 
-''' <summary>IndentHelper part 1 (indents, pending indents, POs, unsupplied products, transfers, drafts) against MariaDB.</summary>
-Public Class IndentHelperPart1Tests
+''' <summary>IndentHelper's indents, pending indents, POs, unsupplied products, transfers and drafts against MariaDB.</summary>
+Public Class IndentHelperIndentTests
     Private Shared ReadOnly Day As New Date(2024, 3, 5)
 
     Shared Sub New()
@@ -20,12 +20,12 @@ Public Class IndentHelperPart1Tests
         Db.Exec("INSERT INTO Batches (StoreCode, BatchID, ProductCode, AlphaBatchID, BatchDescription, Stock, SeasonCode, SizeCode, ColorCode, GenderCode, GarmentTypeCode, ToonLabelCode, AgeGroupCode) VALUES " &
                 "(6001, 600101, 6001, 'H6-A1', 'Blue M', 80, 'Summer', 'M', 'Blue', 'Men', 'Shirt', 'None', 'Adult'), (6002, 600101, 6001, 'H6-A1', 'Blue M', 40, NULL, NULL, NULL, NULL, NULL, NULL, NULL)")
         ' The indent copied on screen and in print: pending 6001 and processed 6002.
-        H6Indent("Pending", 6001, Day, 6001).AddLine(1, 6001, 5, 2, 100, Batch:=600101).AddLine(2, 6002, 2.5, 0, 150)
-        H6Indent("Processed", 6001, Day, 6002).AddLine(1, 6002, 4, 4, 150)
+        StoreIndent("Pending", 6001, Day, 6001).AddLine(1, 6001, 5, 2, 100, Batch:=600101).AddLine(2, 6002, 2.5, 0, 150)
+        StoreIndent("Processed", 6001, Day, 6002).AddLine(1, 6002, 4, 4, 150)
     End Sub
 
     ''' <summary>An indent of store 6002 in series H6, remarked "urgent" at 10:30.</summary>
-    Private Shared Function H6Indent(ByVal Kind As String, ByVal Warehouse As Integer, ByVal IDate As Date, ByVal Number As Integer, Optional ByVal Auto As Boolean = False) As Indent
+    Private Shared Function StoreIndent(ByVal Kind As String, ByVal Warehouse As Integer, ByVal IDate As Date, ByVal Number As Integer, Optional ByVal Auto As Boolean = False) As Indent
         Return Db.AddIndent(Kind, 6002, Warehouse, IDate, "H6", Number, Auto, Remarks:="urgent", IndentTime:="10:30:00")
     End Function
 
@@ -151,8 +151,8 @@ Public Class IndentHelperPart1Tests
         Db.AddStore(6003, "H6 Processing WH", 60, 60, True)
         Db.Exec("INSERT INTO IndentProductGroup VALUES (6001, 'H6 Apparel')")
         Db.Exec("INSERT INTO WebSettings VALUES ('Precision4Quantity', 6002, '1')")
-        H6Indent("Pending", 6003, Day, 6030).AddLine(1, 6001, 2.25, 0, 100)
-        H6Indent("Pending", 6003, Day, 6031, Auto:=True).AddLine(1, 6002, 1, 0, 150)
+        StoreIndent("Pending", 6003, Day, 6030).AddLine(1, 6001, 2.25, 0, 100)
+        StoreIndent("Pending", 6003, Day, 6031, Auto:=True).AddLine(1, 6002, 1, 0, 150)
         Db.Exec("UPDATE PendingIndentHeader SET IndentProductGroupCode = 6001, PickNoteID = 77 WHERE StoreCode = 6002 AND IndentNumber = 6031")
         Dim Manual As String = Nothing, Auto As String = Nothing, None As String = Nothing
         Db.InRequest(6002, Sub()
@@ -179,7 +179,7 @@ Public Class IndentHelperPart1Tests
 
     <Fact>
     Public Sub LinesOfAPendingIndentWithOrWithoutTransaction()
-        H6Indent("Pending", 6001, Day, 6040).AddLine(1, 6001, 5, 5, 100).AddLine(2, 6002, 3, 1, 150)
+        StoreIndent("Pending", 6001, Day, 6040).AddLine(1, 6001, 5, 5, 100).AddLine(2, 6002, 3, 1, 150)
         Using Con As DbConnection = Db.Open()
             Dim All = IndentHelper.GetPendingIndentDetailsLoad("6002", "H6", 6001, "6040", "2024-03-05", "All", "0", "", Con).Tables("LoadIndentProducts")
             Assert.Equal(2, All.Rows.Count)
@@ -204,10 +204,10 @@ Public Class IndentHelperPart1Tests
     <Fact>
     Public Sub MovingAndDeletingPendingIndentsInsideTheCallersTransaction()
         Dim Old = Today.AddDays(-30)
-        H6Indent("Pending", 6001, Day, 6050).AddLine(1, 6001, 2, 0, 100)
-        H6Indent("Pending", 6001, Today, 6051).AddLine(1, 6001, 2, 2, 100)
-        H6Indent("Pending", 6001, Today, 6052).AddLine(1, 6001, 2, 1, 100)
-        H6Indent("Pending", 6001, Old, 6053).AddLine(1, 6001, 2, 1, 100)
+        StoreIndent("Pending", 6001, Day, 6050).AddLine(1, 6001, 2, 0, 100)
+        StoreIndent("Pending", 6001, Today, 6051).AddLine(1, 6001, 2, 2, 100)
+        StoreIndent("Pending", 6001, Today, 6052).AddLine(1, 6001, 2, 1, 100)
+        StoreIndent("Pending", 6001, Old, 6053).AddLine(1, 6001, 2, 1, 100)
         Dim Pending = Function(N As Integer) Count("SELECT COUNT(*) FROM PendingIndentHeader WHERE StoreCode = 6002 AND IndentNumber = @p0", N) + Count("SELECT COUNT(*) FROM PendingIndentDetails WHERE StoreCode = 6002 AND IndentNumber = @p0", N)
         Dim Processed = Function(N As Integer) Count("SELECT COUNT(*) FROM ProcessedIndentHeader WHERE StoreCode = 6002 AND IndentNumber = @p0", N) + Count("SELECT COUNT(*) FROM ProcessedIndentDetails WHERE StoreCode = 6002 AND IndentNumber = @p0", N)
         Using Con As DbConnection = Db.Open()
@@ -235,8 +235,8 @@ Public Class IndentHelperPart1Tests
     <Fact>
     Public Sub PendingIndentsPastTheirLifeTimeGoWithTheirRequestMap()
         Dim Old = Today.AddDays(-20001)
-        H6Indent("Pending", 6001, Old, 6060).AddLine(1, 6001, 2, 0, 100)
-        H6Indent("Pending", 6001, Today.AddDays(-19999), 6061)
+        StoreIndent("Pending", 6001, Old, 6060).AddLine(1, 6001, 2, 0, 100)
+        StoreIndent("Pending", 6001, Today.AddDays(-19999), 6061)
         Db.Exec("INSERT INTO pos_requesttransmap (StoreCode, IndentDate, IndentSeries, IndentNumber) VALUES (6002, @p0, 'H6', 6060)", Old)
         Dim Left = Function() Count("SELECT (SELECT COUNT(*) FROM PendingIndentHeader WHERE StoreCode = 6002 AND IndentNumber IN (6060, 6061)) + " &
                                     "(SELECT COUNT(*) FROM PendingIndentDetails WHERE StoreCode = 6002 AND IndentNumber = 6060) + (SELECT COUNT(*) FROM pos_requesttransmap WHERE StoreCode = 6002)")
@@ -268,8 +268,8 @@ Public Class IndentHelperPart1Tests
     <Fact>
     Public Sub UnsuppliedProductsOfManualOrAutoIndents()
         Db.AddStore(6011, "H6 Unsupplied WH", 60, 60, True)
-        H6Indent("Pending", 6011, Day, 6070).AddLine(1, 6001, 4, 1, 100).AddLine(2, 6002, 2, 2, 150)
-        H6Indent("Pending", 6011, Day, 6071, Auto:=True).AddLine(1, 6001, 3, 0, 100).AddLine(2, 6002, 1, 0, 150)
+        StoreIndent("Pending", 6011, Day, 6070).AddLine(1, 6001, 4, 1, 100).AddLine(2, 6002, 2, 2, 150)
+        StoreIndent("Pending", 6011, Day, 6071, Auto:=True).AddLine(1, 6001, 3, 0, 100).AddLine(2, 6002, 1, 0, 150)
         Using Con As DbConnection = Db.Open()
             Dim Manual = IndentHelper.GetUnsuppliedProducts(Day, Day, 1, 6011, Con)
             Assert.Equal(1, Manual.Rows.Count)

@@ -1,4 +1,4 @@
--- IndentHelper library, part 1: the tables and procedures behind the on-screen indent copy,
+-- IndentHelper library: the tables and procedures behind the on-screen indent copy,
 -- pending POs, pending indents at the warehouse, unsupplied products, transfers from bills and
 -- drafts. Masters another file may also make are created only when missing, and their columns
 -- added only when missing. Indents: TransID 29 is a manual indent (IM, MI), 35 an auto indent
@@ -63,7 +63,7 @@ CREATE TABLE IF NOT EXISTS InterimData (
 
 DELIMITER //
 
--- 1. Indent copy on screen: one pending (Pending 1) or processed (0) indent of store SCode in
+-- Indent copy on screen: one pending (Pending 1) or processed (0) indent of store SCode in
 -- region RCode; each ssp_ pair names the two kinds.
 CREATE PROCEDURE IndentCopyHeader(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
@@ -106,7 +106,7 @@ CREATE PROCEDURE ssp_IndentCopyDetail(IN gDate DATE, IN gSeries VARCHAR(10), IN 
 CREATE PROCEDURE ssp_IndentCopyProcessedDetail(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
   CALL IndentCopyDetail(0, gDate, gSeries, gNumber, SCode, RCode) //
 
--- Garments, on screen and in print (2.): the lines with their batch.
+-- Garments, on screen and in print: the lines with their batch.
 CREATE PROCEDURE IndentCopyGarments(IN Pending TINYINT, IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
 BEGIN
   SELECT d.ProductCode, p.ProductName, b.BatchDescription, d.BatchID AS BatchId, d.IndentQuantity, d.SentQuantity AS Sent,
@@ -126,14 +126,14 @@ CREATE PROCEDURE ssp_IndentCopyDetail4Garments(IN gDate DATE, IN gSeries VARCHAR
 CREATE PROCEDURE ssp_IndentCopyProcessedDetail4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
   CALL IndentCopyGarments(0, gDate, gSeries, gNumber, SCode, RCode) //
 
--- 2. Indent copy for print, garments.
+-- Indent copy for print, garments.
 CREATE PROCEDURE ssp_IndentCopyDetailXML4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
   CALL IndentCopyGarments(1, gDate, gSeries, gNumber, SCode, RCode) //
 
 CREATE PROCEDURE ssp_IndentCopyProcessedDetailXML4Garments(IN gDate DATE, IN gSeries VARCHAR(10), IN gNumber INT, IN SCode INT, IN RCode INT)
   CALL IndentCopyGarments(0, gDate, gSeries, gNumber, SCode, RCode) //
 
--- 3. Pending POs of store SCode in region RCode.
+-- Pending POs of store SCode in region RCode.
 CREATE PROCEDURE ssp_GetPendingPOHeader(IN RCode INT, IN SCode INT)
 BEGIN
   SELECT s.RegionCode, h.StoreCode, s.StoreName, h.PODate, su.SupplierName, h.TempPOSeries, h.TempPONumber, h.POType, h.UserName
@@ -165,7 +165,7 @@ BEGIN
   ORDER BY d.ProductCode;
 END //
 
--- 4. Pending indents to warehouse WareHouseCode of one kind (TransID: 35 auto for IA, 29 manual
+-- Pending indents to warehouse WareHouseCode of one kind (TransID: 35 auto for IA, 29 manual
 -- for IM; IndentSelection names the same kind), with their totals. The time goes out as text (the
 -- caller turns each value into an attribute string).
 CREATE PROCEDURE ssp_PendingIndent4PendingProcessing(IN IndentSelection VARCHAR(2), IN WareHouseCode INT, IN TransID INT)
@@ -180,7 +180,7 @@ BEGIN
   ORDER BY h.IndentDate, h.IndentTime, h.StoreCode, h.IndentSeries, h.IndentNumber;
 END //
 
--- 5. The lines of one pending indent to warehouse WarehouseCode with the warehouse's stock of
+-- The lines of one pending indent to warehouse WarehouseCode with the warehouse's stock of
 -- each product. ListType 'Pending' keeps the lines not fully sent, any other value all lines;
 -- IsSpecific '1' (or 'True') keeps only product Specificcode.
 CREATE PROCEDURE ssp_LoadIndentProducts(IN StoreCode INT, IN IndentSeries VARCHAR(10), IN WarehouseCode INT, IN IndentNumber INT,
@@ -207,7 +207,7 @@ BEGIN
   CALL ssp_LoadIndentProducts(StoreCode, IndentSeries, WarehouseCode, IndentNumber, IndentDate, ListType, IsSpecific, Specificcode);
 END //
 
--- 6. Moving pending indents (of store SCode, series and number, any date) to the processed tables.
+-- Moving pending indents (of store SCode, series and number, any date) to the processed tables.
 CREATE PROCEDURE ssp_MovePendingIndents2Processed(IN SCode INT, IN IndentSeries VARCHAR(10), IN IndentNumber INT)
 BEGIN
   INSERT INTO ProcessedIndentHeader SELECT h.* FROM PendingIndentHeader h
@@ -249,7 +249,7 @@ BEGIN
   DELETE h FROM PendingIndentHeader h WHERE h.IndentDate < CURDATE() - INTERVAL LifeTime DAY;
 END //
 
--- 7. Summary of one pending indent to warehouse WareHouseCode: its lines, the lines something
+-- Summary of one pending indent to warehouse WareHouseCode: its lines, the lines something
 -- was sent for, and the quantities asked and sent.
 CREATE PROCEDURE ssp_LoadIndentSummaryProductsValues(IN IndentDate DATE, IN IndentNumber INT, IN IndentSeries VARCHAR(10), IN storeCode INT, IN WareHouseCode INT)
 BEGIN
@@ -261,7 +261,7 @@ BEGIN
   GROUP BY h.StoreCode, h.IndentDate, h.IndentSeries, h.IndentNumber;
 END //
 
--- 8. Unsupplied products: lines of pending manual (MI) or auto (AI) indents to warehouse Wcode
+-- Unsupplied products: lines of pending manual (MI) or auto (AI) indents to warehouse Wcode
 -- dated fDate to tDate that are not fully sent; the update clears what is left of them.
 CREATE PROCEDURE ClearUnsuppliedProducts(IN TransID INT, IN fDate DATE, IN tDate DATE, IN Wcode INT)
 BEGIN
@@ -292,7 +292,7 @@ CREATE PROCEDURE ssp_ClearUnsuppliedProductsUpdateMI(IN fDate DATE, IN tDate DAT
 CREATE PROCEDURE ssp_ClearUnsuppliedProductsUpdateAI(IN fDate DATE, IN tDate DATE, IN Wcode INT)
   CALL ClearUnsuppliedProductsUpdate(35, fDate, tDate, Wcode) //
 
--- 10. The drafts of one user at one till terminal of a store.
+-- The drafts of one user at one till terminal of a store.
 CREATE PROCEDURE ssp_GetInterimDataInfo(IN StoreCode INT, IN TermNumber INT, IN UserName VARCHAR(30))
 BEGIN
   SELECT i.InterimID, i.ModuleName, i.SaveType, i.SavedOn, i.InterimXML

@@ -3,8 +3,8 @@ Imports System.Xml
 Imports Fennoren.Shopaid.Data4Sql
 Imports Fennoren.Web.eShopaidIndentPrintUtil
 
-''' <summary>IndentHelper part 2 (products, batches, taxes, units, SMS) against MariaDB.</summary>
-Public Class IndentHelperPart2Tests
+''' <summary>IndentHelper's products, batches, taxes, units and SMS against MariaDB.</summary>
+Public Class IndentHelperProductTests
     Shared Sub New()
         Db.AddStore(7001, "H7 Warehouse", 71, 71, True)
         Db.AddStore(7002, "H7 Store", 71, 71, False, 7001)
