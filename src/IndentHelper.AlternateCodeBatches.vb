@@ -13,17 +13,13 @@ Partial Public Class IndentHelper
         Dim rdr As Common.DbDataReader
         Dim da As Common.DbDataAdapter
         Dim ds As DataSet
-        Dim dtbl As DataTable
         Dim AttrXMLString As String
-        Dim fld As XmlElement
-        Dim taxLnk As Fennoren.Shopaid.Data4Sql.StateTaxCategoryLink
+        Dim BatchEle As XmlElement
         Dim xmlDoc As XmlDocument
         Dim row As DataRow
         Dim xmlstring As String
         Dim PricePrecision As String
         Dim PricePrecisionFmt As String
-
-        Dim qtyPrecision As String
 
         Dim PrecisionFmt4Amount As String
         Dim PrecisionFmt4Price As String
@@ -54,194 +50,194 @@ Partial Public Class IndentHelper
                 xmlDoc = New XmlDocument
                 xmlDoc.LoadXml("<Batches4AltCode></Batches4AltCode>")
                 While rdr.Read
-                    fld = xmlDoc.CreateElement("Batch")
+                    BatchEle = xmlDoc.CreateElement("Batch")
 
                     ' A null column leaves its attribute off rather than writing it empty.
                     ' GetOrdinal still throws if the procedure stops returning a listed column, so
                     ' every column named here must stay in the result set.
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ProductCode")) Then
-                        fld.SetAttribute("ProductCode", rdr.GetValue(rdr.GetOrdinal("ProductCode")))
+                        BatchEle.SetAttribute("ProductCode", rdr.GetValue(rdr.GetOrdinal("ProductCode")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ProductName")) Then
-                        fld.SetAttribute("ProductName", rdr.GetValue(rdr.GetOrdinal("ProductName")))
+                        BatchEle.SetAttribute("ProductName", rdr.GetValue(rdr.GetOrdinal("ProductName")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("BatchCode")) Then
-                        fld.SetAttribute("BatchCode", rdr.GetValue(rdr.GetOrdinal("BatchCode")))
+                        BatchEle.SetAttribute("BatchCode", rdr.GetValue(rdr.GetOrdinal("BatchCode")))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("BatchDescription")) Then
-                        fld.SetAttribute("BatchDescription", rdr.GetValue(rdr.GetOrdinal("BatchDescription")))
+                        BatchEle.SetAttribute("BatchDescription", rdr.GetValue(rdr.GetOrdinal("BatchDescription")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("SalePrice")) Then
-                        fld.SetAttribute("SalePrice", Format(rdr.GetValue(rdr.GetOrdinal("SalePrice")), PrecisionFmt4Price))
+                        BatchEle.SetAttribute("SalePrice", Format(rdr.GetValue(rdr.GetOrdinal("SalePrice")), PrecisionFmt4Price))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("Stock")) Then
-                        fld.SetAttribute("Stock", Format(rdr.GetValue(rdr.GetOrdinal("Stock")), PrecisionFmt4Qty))
+                        BatchEle.SetAttribute("Stock", Format(rdr.GetValue(rdr.GetOrdinal("Stock")), PrecisionFmt4Qty))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("SaleUnit")) Then
-                        fld.SetAttribute("SaleUnit", Format(rdr.GetValue(rdr.GetOrdinal("SaleUnit")), PricePrecisionFmt))
+                        BatchEle.SetAttribute("SaleUnit", Format(rdr.GetValue(rdr.GetOrdinal("SaleUnit")), PricePrecisionFmt))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("MRP")) Then
-                        fld.SetAttribute("MRP", Format(rdr.GetValue(rdr.GetOrdinal("MRP")), PrecisionFmt4Amount))
+                        BatchEle.SetAttribute("MRP", Format(rdr.GetValue(rdr.GetOrdinal("MRP")), PrecisionFmt4Amount))
                     End If
                     ' Dates are written day first as dd/MM/yyyy; anything parsing ExpiryDate or
                     ' LastReceiveDate must read them in that order.
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ExpiryDate")) Then
-                        fld.SetAttribute("ExpiryDate", Format(rdr.GetDateTime(rdr.GetOrdinal("ExpiryDate")), "dd/MM/yyyy"))
+                        BatchEle.SetAttribute("ExpiryDate", Format(rdr.GetDateTime(rdr.GetOrdinal("ExpiryDate")), "dd/MM/yyyy"))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("PurchaseUnit")) Then
-                        fld.SetAttribute("PurchaseUnit", Format(rdr.GetValue(rdr.GetOrdinal("PurchaseUnit")), PrecisionFmt4Qty))
+                        BatchEle.SetAttribute("PurchaseUnit", Format(rdr.GetValue(rdr.GetOrdinal("PurchaseUnit")), PrecisionFmt4Qty))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("PurchaseTaxCode")) Then
-                        fld.SetAttribute("PurchaseTaxCode", rdr.GetValue(rdr.GetOrdinal("PurchaseTaxCode")))
+                        BatchEle.SetAttribute("PurchaseTaxCode", rdr.GetValue(rdr.GetOrdinal("PurchaseTaxCode")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("SalesTaxCode")) Then
-                        fld.SetAttribute("SalesTaxCode", rdr.GetValue(rdr.GetOrdinal("SalesTaxCode")))
+                        BatchEle.SetAttribute("SalesTaxCode", rdr.GetValue(rdr.GetOrdinal("SalesTaxCode")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("PurchaseTax")) Then
-                        fld.SetAttribute("PurchaseTax", rdr.GetValue(rdr.GetOrdinal("PurchaseTax")))
+                        BatchEle.SetAttribute("PurchaseTax", rdr.GetValue(rdr.GetOrdinal("PurchaseTax")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("SaleTax")) Then
-                        fld.SetAttribute("SaleTax", rdr.GetValue(rdr.GetOrdinal("SaleTax")))
+                        BatchEle.SetAttribute("SaleTax", rdr.GetValue(rdr.GetOrdinal("SaleTax")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("LastReceiveDate")) Then
-                        fld.SetAttribute("LastReceiveDate", Format(rdr.GetDateTime(rdr.GetOrdinal("LastReceiveDate")), "dd/MM/yyyy"))
+                        BatchEle.SetAttribute("LastReceiveDate", Format(rdr.GetDateTime(rdr.GetOrdinal("LastReceiveDate")), "dd/MM/yyyy"))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("LocationID")) Then
-                        fld.SetAttribute("LocationID", rdr.GetValue(rdr.GetOrdinal("LocationID")))
+                        BatchEle.SetAttribute("LocationID", rdr.GetValue(rdr.GetOrdinal("LocationID")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("PurchasePrice")) Then
-                        fld.SetAttribute("PurchasePrice", Format(rdr.GetValue(rdr.GetOrdinal("PurchasePrice")), PrecisionFmt4Price))
+                        BatchEle.SetAttribute("PurchasePrice", Format(rdr.GetValue(rdr.GetOrdinal("PurchasePrice")), PrecisionFmt4Price))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ItemCost")) Then
-                        fld.SetAttribute("ItemCost", Format(rdr.GetValue(rdr.GetOrdinal("ItemCost")), PrecisionFmt4Price))
+                        BatchEle.SetAttribute("ItemCost", Format(rdr.GetValue(rdr.GetOrdinal("ItemCost")), PrecisionFmt4Price))
                     End If
 
                     ' The procedure's Description column is written under the attribute name
                     ' LocationDesc.
                     If Not rdr.IsDBNull(rdr.GetOrdinal("Description")) Then
-                        fld.SetAttribute("LocationDesc", rdr.GetValue(rdr.GetOrdinal("Description")))
+                        BatchEle.SetAttribute("LocationDesc", rdr.GetValue(rdr.GetOrdinal("Description")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ScheduleCode")) Then
-                        fld.SetAttribute("ScheduleCode", rdr.GetValue(rdr.GetOrdinal("ScheduleCode")))
+                        BatchEle.SetAttribute("ScheduleCode", rdr.GetValue(rdr.GetOrdinal("ScheduleCode")))
                     End If
 
                     ' BatchID is the one column that always appears, as an empty string when null,
                     ' so every Batch element carries it.
                     If Not rdr.IsDBNull(rdr.GetOrdinal("BatchID")) Then
-                        fld.SetAttribute("BatchID", rdr.GetValue(rdr.GetOrdinal("BatchID")))
+                        BatchEle.SetAttribute("BatchID", rdr.GetValue(rdr.GetOrdinal("BatchID")))
                     Else
-                        fld.SetAttribute("BatchID", "")
+                        BatchEle.SetAttribute("BatchID", "")
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("Margin")) Then
                         ' The named "Fixed" format always gives two decimals, whatever the
                         ' configured precisions are; for example 0.5 becomes "0.50" and 12.345
                         ' becomes "12.35".
-                        fld.SetAttribute("Margin", Format(rdr.GetValue(rdr.GetOrdinal("Margin")), "FIXED"))
+                        BatchEle.SetAttribute("Margin", Format(rdr.GetValue(rdr.GetOrdinal("Margin")), "FIXED"))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("SupplierName")) Then
-                        fld.SetAttribute("SupplierName", Format(rdr.GetValue(rdr.GetOrdinal("SupplierName")), ""))
+                        BatchEle.SetAttribute("SupplierName", Format(rdr.GetValue(rdr.GetOrdinal("SupplierName")), ""))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("InvoiceNo")) Then
-                        fld.SetAttribute("InvoiceNo", rdr.GetValue(rdr.GetOrdinal("InvoiceNo")))
+                        BatchEle.SetAttribute("InvoiceNo", rdr.GetValue(rdr.GetOrdinal("InvoiceNo")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ProductTypeForProduction")) Then
-                        fld.SetAttribute("ProductTypeForProduction", rdr.GetValue(rdr.GetOrdinal("ProductTypeForProduction")))
+                        BatchEle.SetAttribute("ProductTypeForProduction", rdr.GetValue(rdr.GetOrdinal("ProductTypeForProduction")))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("SupCurrency")) Then
-                        fld.SetAttribute("SupCurrency", rdr.GetValue(rdr.GetOrdinal("SupCurrency")))
+                        BatchEle.SetAttribute("SupCurrency", rdr.GetValue(rdr.GetOrdinal("SupCurrency")))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("StoreCurrency")) Then
-                        fld.SetAttribute("StoreCurrency", rdr.GetValue(rdr.GetOrdinal("StoreCurrency")))
+                        BatchEle.SetAttribute("StoreCurrency", rdr.GetValue(rdr.GetOrdinal("StoreCurrency")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("AlphaBatchID")) Then
-                        fld.SetAttribute("AlphaBatchID", rdr.GetValue(rdr.GetOrdinal("AlphaBatchID")))
+                        BatchEle.SetAttribute("AlphaBatchID", rdr.GetValue(rdr.GetOrdinal("AlphaBatchID")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("Season")) Then
-                        fld.SetAttribute("Season", rdr.GetValue(rdr.GetOrdinal("Season")))
+                        BatchEle.SetAttribute("Season", rdr.GetValue(rdr.GetOrdinal("Season")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("Size")) Then
-                        fld.SetAttribute("Size", rdr.GetValue(rdr.GetOrdinal("Size")))
+                        BatchEle.SetAttribute("Size", rdr.GetValue(rdr.GetOrdinal("Size")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("Color")) Then
-                        fld.SetAttribute("Color", rdr.GetValue(rdr.GetOrdinal("Color")))
+                        BatchEle.SetAttribute("Color", rdr.GetValue(rdr.GetOrdinal("Color")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("Gender")) Then
-                        fld.SetAttribute("Gender", rdr.GetValue(rdr.GetOrdinal("Gender")))
+                        BatchEle.SetAttribute("Gender", rdr.GetValue(rdr.GetOrdinal("Gender")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("GarmentType")) Then
-                        fld.SetAttribute("GarmentType", rdr.GetValue(rdr.GetOrdinal("GarmentType")))
+                        BatchEle.SetAttribute("GarmentType", rdr.GetValue(rdr.GetOrdinal("GarmentType")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ToonLabel")) Then
-                        fld.SetAttribute("ToonLabel", rdr.GetValue(rdr.GetOrdinal("ToonLabel")))
+                        BatchEle.SetAttribute("ToonLabel", rdr.GetValue(rdr.GetOrdinal("ToonLabel")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("AgeGroup")) Then
-                        fld.SetAttribute("AgeGroup", rdr.GetValue(rdr.GetOrdinal("AgeGroup")))
+                        BatchEle.SetAttribute("AgeGroup", rdr.GetValue(rdr.GetOrdinal("AgeGroup")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("AgeGroupCode")) Then
-                        fld.SetAttribute("AgeGroupCode", rdr.GetValue(rdr.GetOrdinal("AgeGroupCode")))
+                        BatchEle.SetAttribute("AgeGroupCode", rdr.GetValue(rdr.GetOrdinal("AgeGroupCode")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ColorCode")) Then
-                        fld.SetAttribute("ColorCode", rdr.GetValue(rdr.GetOrdinal("ColorCode")))
+                        BatchEle.SetAttribute("ColorCode", rdr.GetValue(rdr.GetOrdinal("ColorCode")))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("GenderCode")) Then
-                        fld.SetAttribute("GenderCode", rdr.GetValue(rdr.GetOrdinal("GenderCode")))
+                        BatchEle.SetAttribute("GenderCode", rdr.GetValue(rdr.GetOrdinal("GenderCode")))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("GarmentTypeCode")) Then
-                        fld.SetAttribute("GarmentTypeCode", rdr.GetValue(rdr.GetOrdinal("GarmentTypeCode")))
+                        BatchEle.SetAttribute("GarmentTypeCode", rdr.GetValue(rdr.GetOrdinal("GarmentTypeCode")))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("SeasonCode")) Then
-                        fld.SetAttribute("SeasonCode", rdr.GetValue(rdr.GetOrdinal("SeasonCode")))
+                        BatchEle.SetAttribute("SeasonCode", rdr.GetValue(rdr.GetOrdinal("SeasonCode")))
                     End If
                     If Not rdr.IsDBNull(rdr.GetOrdinal("SizeCode")) Then
-                        fld.SetAttribute("SizeCode", rdr.GetValue(rdr.GetOrdinal("SizeCode")))
+                        BatchEle.SetAttribute("SizeCode", rdr.GetValue(rdr.GetOrdinal("SizeCode")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ToonLabelCode")) Then
-                        fld.SetAttribute("ToonLabelCode", rdr.GetValue(rdr.GetOrdinal("ToonLabelCode")))
+                        BatchEle.SetAttribute("ToonLabelCode", rdr.GetValue(rdr.GetOrdinal("ToonLabelCode")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("Remarks")) Then
-                        fld.SetAttribute("Remarks", rdr.GetValue(rdr.GetOrdinal("Remarks")))
+                        BatchEle.SetAttribute("Remarks", rdr.GetValue(rdr.GetOrdinal("Remarks")))
                     End If
 
                     If Not rdr.IsDBNull(rdr.GetOrdinal("ProductType")) Then
-                        fld.SetAttribute("ProductType", rdr.GetValue(rdr.GetOrdinal("ProductType")))
+                        BatchEle.SetAttribute("ProductType", rdr.GetValue(rdr.GetOrdinal("ProductType")))
                     End If
 
                     ' These two columns have no null check, so the procedure must return a value
                     ' for both on every row; a DBNull here fails the conversion to String.
-                    fld.SetAttribute("StyleCode", rdr.GetValue(rdr.GetOrdinal("StyleCode")))
-                    fld.SetAttribute("AlternateProductCodes", rdr.GetValue(rdr.GetOrdinal("AlternateProductCodes")))
+                    BatchEle.SetAttribute("StyleCode", rdr.GetValue(rdr.GetOrdinal("StyleCode")))
+                    BatchEle.SetAttribute("AlternateProductCodes", rdr.GetValue(rdr.GetOrdinal("AlternateProductCodes")))
                     ' Qty is always emitted empty; no quantity comes from the batch data.
-                    fld.SetAttribute("Qty", "")
-                    xmlDoc.DocumentElement.AppendChild(fld)
+                    BatchEle.SetAttribute("Qty", "")
+                    xmlDoc.DocumentElement.AppendChild(BatchEle)
                 End While
                 ' The reader is closed before the attribute procedure runs on the same connection.
                 ' Setting it to Nothing keeps the Finally block from closing it a second time.
@@ -270,7 +266,6 @@ Partial Public Class IndentHelper
                 da.SelectCommand = Cmd
                 da.Fill(ds)
 
-                AttrXMLString = ""
                 ' The attribute XML is built as text, so element and attribute names here must
                 ' match what readers of this string expect. With one colour it looks like
                 ' "<ProductAttributes><Color Code='R'  Name = 'Red'/></ProductAttributes>".

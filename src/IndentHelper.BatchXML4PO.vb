@@ -40,7 +40,6 @@ Partial Public Class IndentHelper
             ' CInt throws on non-numeric text. A StoreCode of "12" gives the filter
             ' StoreCode=12.
             S = New Store("StoreCode=" & CInt(StoreCode), Con, Trans, False, Shopaid.DBRowLockType.NoLock, False, Nothing)
-            PrecisionFmt = S.Precision
             ' Only MRP uses the store's own precision. The result is a pattern for VB's Format
             ' function; if the pattern were "0.00", a value of 12.5 would be written as
             ' "12.50".

@@ -10,76 +10,50 @@ Partial Public Class IndentHelper
     Public Shared Function GetProduct4AutoIndent(ByVal StoreCode As Integer, ByVal ProductSelection As String, ByVal Con As Common.DbConnection) As String
         Dim Cmd As Common.DbCommand
         Dim Reader As Common.DbDataReader
-        Dim Adp As Common.DbDataAdapter = Nothing
-        Dim ST As String = ""
         Dim Node As Xml.XmlElement
-        Dim QtyFmt, CostFmt As String
+        Dim AmtFmt, CostFmt As String
         Dim StockFmt As String
-        Dim Bulk As SqlClient.SqlBulkCopy = Nothing
-        Dim MyStream As IO.StreamReader = Nothing
-        Dim DestinFile As String = ""
-        Dim Ds As DataSet
-        Dim Dt As DataTable = Nothing
-        Dim SQLTrans As Common.DbTransaction = Nothing
         Dim HD As Xml.XmlDocument
         Try
             ' Precision comes from the session's UserStore, not from StoreCode, so this needs a
             ' live HttpContext with session state. MRP and Value use Precision, prices and costs
             ' use Precision4Cost, and stock and sale quantities use Precision4Quantity.
             CostFmt = Helper.GetPrecision4FormatFnc(Helper.GetWebSettingsOptionValue("Precision4Cost", System.Web.HttpContext.Current.Session("UserStore"), Con))
-            QtyFmt = Helper.GetPrecision4FormatFnc(Helper.GetWebSettingsOptionValue("Precision", System.Web.HttpContext.Current.Session("UserStore"), Con))
+            AmtFmt = Helper.GetPrecision4FormatFnc(Helper.GetWebSettingsOptionValue("Precision", System.Web.HttpContext.Current.Session("UserStore"), Con))
             StockFmt = Helper.GetPrecision4FormatFnc(Helper.GetWebSettingsOptionValue("Precision4Quantity", System.Web.HttpContext.Current.Session("UserStore"), Con))
 
             Cmd = Factory.CreateCommand(Con)
-            ST = "1"
             With Cmd
-                ST = "2"
                 .Connection = Con
-                ST = "3"
-                ST = "4"
                 .CommandType = CommandType.StoredProcedure
-                ST = "5"
                 ' A timeout of 0 makes the command wait without limit, so a slow procedure holds
                 ' the request instead of failing.
                 .CommandTimeout = 0
-                ST = "6"
                 If ProductSelection = "Manufacturer" Then
-                    ST = "7"
                     .CommandText = "ssp_GetProducts4AutoIndentMfrwise"
                 ElseIf ProductSelection = "Brand" Then
-                    ST = "8"
                     .CommandText = "ssp_GetProducts4AutoIndentBrandwise"
                 ElseIf ProductSelection = "Category" Then
-                    ST = "9"
                     .CommandText = "ssp_GetProducts4AutoIndentCategorywise"
                 ElseIf ProductSelection = "Supplier" Then
-                    ST = "10"
                     .CommandText = "ssp_GetProducts4AutoIndentSupplierwise"
                 End If
                 .Parameters.Add(Factory.CreateParameter(Con, "SCode", StoreCode))
-                ST = "11"
             End With
             Reader = Cmd.ExecuteReader
             ' HasRows is checked before the Ordered filter. If rows come back but none has Ordered
             ' above zero, the result is an empty AutoIndentInfo root rather than "-No Records-",
             ' so callers must treat both as empty.
             If Reader.HasRows Then
-                ST = "13"
                 HD = New Xml.XmlDocument
                 HD.LoadXml("<AutoIndentInfo></AutoIndentInfo>")
-                ST = "14"
                 Do While Reader.Read
-                    ST = "15"
                     If Not Reader.IsDBNull(Reader.GetOrdinal("Ordered")) Then
-                        ST = "16"
                         ' Val reads the leading number and gives 0 for non-numeric text. For
                         ' example, "2.5" keeps the row, while "0", "-1" or "abc" drop it.
                         If Val(Reader.GetValue(Reader.GetOrdinal("Ordered"))) > 0 Then
-                            ST = "17"
                             Node = HD.CreateElement("Product")
-                            ST = "18"
                             If Not Reader.IsDBNull(Reader.GetOrdinal("Name")) Then Node.SetAttribute("Name", Reader.GetValue(Reader.GetOrdinal("Name")))
-                            ST = "19"
                             If Not Reader.IsDBNull(Reader.GetOrdinal("ProductCode")) Then Node.SetAttribute("ProductCode", Reader.GetValue(Reader.GetOrdinal("ProductCode")))
                             If Not Reader.IsDBNull(Reader.GetOrdinal("ProductName")) Then Node.SetAttribute("ProductName", Reader.GetValue(Reader.GetOrdinal("ProductName")))
                             ' Format applies the pattern from GetPrecision4FormatFnc, so with a
@@ -88,7 +62,7 @@ Partial Public Class IndentHelper
                             If Not Reader.IsDBNull(Reader.GetOrdinal("MinStock")) Then Node.SetAttribute("MinStock", Format(Reader.GetValue(Reader.GetOrdinal("MinStock")), StockFmt))
                             If Not Reader.IsDBNull(Reader.GetOrdinal("MaxStock")) Then Node.SetAttribute("MaxStock", Format(Reader.GetValue(Reader.GetOrdinal("MaxStock")), StockFmt))
                             If Not Reader.IsDBNull(Reader.GetOrdinal("Stock")) Then Node.SetAttribute("Stock", Format(Reader.GetValue(Reader.GetOrdinal("Stock")), StockFmt))
-                            If Not Reader.IsDBNull(Reader.GetOrdinal("MRP")) Then Node.SetAttribute("MRP", Format(Reader.GetValue(Reader.GetOrdinal("MRP")), QtyFmt))
+                            If Not Reader.IsDBNull(Reader.GetOrdinal("MRP")) Then Node.SetAttribute("MRP", Format(Reader.GetValue(Reader.GetOrdinal("MRP")), AmtFmt))
                             If Not Reader.IsDBNull(Reader.GetOrdinal("ItemCost")) Then Node.SetAttribute("ItemCost", Format(Reader.GetValue(Reader.GetOrdinal("ItemCost")), CostFmt))
                             If Not Reader.IsDBNull(Reader.GetOrdinal("PurchasePrice")) Then Node.SetAttribute("PurchasePrice", Format(Reader.GetValue(Reader.GetOrdinal("PurchasePrice")), CostFmt))
                             If Not Reader.IsDBNull(Reader.GetOrdinal("PurchaseUnit")) Then Node.SetAttribute("PurchaseUnit", Format(Reader.GetValue(Reader.GetOrdinal("PurchaseUnit")), StockFmt))
@@ -105,7 +79,7 @@ Partial Public Class IndentHelper
                             If Not Reader.IsDBNull(Reader.GetOrdinal("PrevMonthSaleQty")) Then Node.SetAttribute("PrevMonthSaleQty", Format(Reader.GetValue(Reader.GetOrdinal("PrevMonthSaleQty")), StockFmt))
                             If Not Reader.IsDBNull(Reader.GetOrdinal("CurMonthSaleQty")) Then Node.SetAttribute("CurMonthSaleQty", Format(Reader.GetValue(Reader.GetOrdinal("CurMonthSaleQty")), StockFmt))
 
-                            If Not Reader.IsDBNull(Reader.GetOrdinal("Value")) Then Node.SetAttribute("Value", Format(Reader.GetValue(Reader.GetOrdinal("Value")), QtyFmt))
+                            If Not Reader.IsDBNull(Reader.GetOrdinal("Value")) Then Node.SetAttribute("Value", Format(Reader.GetValue(Reader.GetOrdinal("Value")), AmtFmt))
                             ' WareHouse is always present, and a null column is written as "0".
                             If Not Reader.IsDBNull(Reader.GetOrdinal("WareHouse")) Then Node.SetAttribute("WareHouse", Reader.GetValue(Reader.GetOrdinal("WareHouse"))) Else Node.SetAttribute("WareHouse", "0")
                             ' VATAmount is always present and always empty here.
@@ -123,10 +97,8 @@ Partial Public Class IndentHelper
                             'Code to be set during save
 
 
-                            ST = "20"
 
                             HD.DocumentElement.AppendChild(Node)
-                            ST = "21"
                         End If
                     End If
                 Loop

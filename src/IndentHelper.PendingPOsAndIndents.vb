@@ -268,9 +268,9 @@ Partial Public Class IndentHelper
                     End If
                     '...Calculate vat amount now based on tax on purchase price if flagged.
                     If iTaxPercentOnPurchasePrice <> 0 Then
-                        dVatValue = iOrdered * dPurchasePrice * CDbl(iTaxPercentOnPurchasePrice / 100)
+                        dVatValue = iOrdered * dPurchasePrice * (iTaxPercentOnPurchasePrice / 100)
                     Else '....Otherwise calculate vat amount based on tax on  mrp
-                        dVatValue = iOrdered * dMRP * CDbl(iTaxPercentOnMRP / 100)
+                        dVatValue = iOrdered * dMRP * (iTaxPercentOnMRP / 100)
                     End If
                     ' VATAmount is always written, even as 0. It is not rounded and is
                     ' converted with the current culture, unlike the FIXED-formatted price

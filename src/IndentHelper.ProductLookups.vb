@@ -196,40 +196,40 @@ Partial Public Class IndentHelper
             DA.Fill(DT)
             If (DT.Rows.Count > 0) Then
                 Dim xD As New System.Xml.XmlDocument
-                Dim nP As System.Xml.XmlElement
+                Dim ProductEle As System.Xml.XmlElement
                 Dim DR As DataRow
                 xD.LoadXml("<Products></Products>")
                 For Each DR In DT.Rows
-                    nP = xD.CreateElement("Product")
+                    ProductEle = xD.CreateElement("Product")
                     ' A null column leaves its attribute out rather than writing an empty value,
                     ' so consumers must treat a missing attribute as null. Every column named here
                     ' must be in the procedure's result, or DataRow.Item throws.
-                    If Not IsDBNull(DR.Item("ProductName")) Then nP.SetAttribute("ProductName", CStr(DR.Item("ProductName")))
-                    If Not IsDBNull(DR.Item("ProductCode")) Then nP.SetAttribute("ProductCode", CStr(DR.Item("ProductCode")))
-                    If Not IsDBNull(DR.Item("MinStock")) Then nP.SetAttribute("MinStock", CStr(DR.Item("MinStock")))
-                    If Not IsDBNull(DR.Item("MaxStock")) Then nP.SetAttribute("MaxStock", CStr(DR.Item("MaxStock")))
-                    If Not IsDBNull(DR.Item("CurMonthQty")) Then nP.SetAttribute("CurMonthQty", CStr(DR.Item("CurMonthQty")))
-                    If Not IsDBNull(DR.Item("PrevMonthQty")) Then nP.SetAttribute("PrevMonthQty", CStr(DR.Item("PrevMonthQty")))
-                    If Not IsDBNull(DR.Item("Stock")) Then nP.SetAttribute("Stock", CStr(DR.Item("Stock")))
-                    If Not IsDBNull(DR.Item("MRP")) Then nP.SetAttribute("MRP", CStr(DR.Item("MRP")))
-                    If Not IsDBNull(DR.Item("ItemCost")) Then nP.SetAttribute("ItemCost", CStr(DR.Item("ItemCost")))
-                    If Not IsDBNull(DR.Item("PurchaseUnit")) Then nP.SetAttribute("PurchaseUnit", CStr(DR.Item("PurchaseUnit")))
-                    If Not IsDBNull(DR.Item("PurchasePrice")) Then nP.SetAttribute("PurchasePrice", CStr(DR.Item("PurchasePrice")))
-                    If Not IsDBNull(DR.Item("PurchaseTaxCode")) Then nP.SetAttribute("PurchaseTaxCode", CStr(DR.Item("PurchaseTaxCode")))
-                    If Not IsDBNull(DR.Item("SalesUnit")) Then nP.SetAttribute("SalesUnit", CStr(DR.Item("SalesUnit")))
-                    If Not IsDBNull(DR.Item("SalesPrice")) Then nP.SetAttribute("SalesPrice", CStr(DR.Item("SalesPrice")))
-                    If Not IsDBNull(DR.Item("SalesTaxCode")) Then nP.SetAttribute("SalesTaxCode", CStr(DR.Item("SalesTaxCode")))
-                    If Not IsDBNull(DR.Item("UnsuppliedQuantity")) Then nP.SetAttribute("UnsuppliedQuantity", CStr(DR.Item("UnsuppliedQuantity")))
-                    If Not IsDBNull(DR.Item("Supplied")) Then nP.SetAttribute("Supplied", CStr(DR.Item("Supplied")))
-                    If Not IsDBNull(DR.Item("BulkDescription")) Then nP.SetAttribute("BulkDescription", CStr(DR.Item("BulkDescription")))
-                    If Not IsDBNull(DR.Item("AlphaBatchID")) Then nP.SetAttribute("AlphaBatchID", CStr(DR.Item("AlphaBatchID")))
-                    If Not IsDBNull(DR.Item("HasMultipleUnits")) Then nP.SetAttribute("HasMultipleUnits", CStr(DR.Item("HasMultipleUnits")))
-                    If Not IsDBNull(DR.Item("UOMCode")) Then nP.SetAttribute("UOMCode", CStr(DR.Item("UOMCode")))
-                    If Not IsDBNull(DR.Item("UOMDesc")) Then nP.SetAttribute("UOMDesc", CStr(DR.Item("UOMDesc")))
-                    If Not IsDBNull(DR.Item("BaseUOMQty")) Then nP.SetAttribute("BaseUOMQty", CStr(DR.Item("BaseUOMQty")))
-                    If Not IsDBNull(DR.Item("WareHouse")) Then nP.SetAttribute("WareHouse", CStr(DR.Item("WareHouse")))
-                    If Not IsDBNull(DR.Item("AllowFractions")) Then nP.SetAttribute("AllowFractions", CStr(DR.Item("AllowFractions")))
-                    xD.DocumentElement.AppendChild(nP)
+                    If Not IsDBNull(DR.Item("ProductName")) Then ProductEle.SetAttribute("ProductName", CStr(DR.Item("ProductName")))
+                    If Not IsDBNull(DR.Item("ProductCode")) Then ProductEle.SetAttribute("ProductCode", CStr(DR.Item("ProductCode")))
+                    If Not IsDBNull(DR.Item("MinStock")) Then ProductEle.SetAttribute("MinStock", CStr(DR.Item("MinStock")))
+                    If Not IsDBNull(DR.Item("MaxStock")) Then ProductEle.SetAttribute("MaxStock", CStr(DR.Item("MaxStock")))
+                    If Not IsDBNull(DR.Item("CurMonthQty")) Then ProductEle.SetAttribute("CurMonthQty", CStr(DR.Item("CurMonthQty")))
+                    If Not IsDBNull(DR.Item("PrevMonthQty")) Then ProductEle.SetAttribute("PrevMonthQty", CStr(DR.Item("PrevMonthQty")))
+                    If Not IsDBNull(DR.Item("Stock")) Then ProductEle.SetAttribute("Stock", CStr(DR.Item("Stock")))
+                    If Not IsDBNull(DR.Item("MRP")) Then ProductEle.SetAttribute("MRP", CStr(DR.Item("MRP")))
+                    If Not IsDBNull(DR.Item("ItemCost")) Then ProductEle.SetAttribute("ItemCost", CStr(DR.Item("ItemCost")))
+                    If Not IsDBNull(DR.Item("PurchaseUnit")) Then ProductEle.SetAttribute("PurchaseUnit", CStr(DR.Item("PurchaseUnit")))
+                    If Not IsDBNull(DR.Item("PurchasePrice")) Then ProductEle.SetAttribute("PurchasePrice", CStr(DR.Item("PurchasePrice")))
+                    If Not IsDBNull(DR.Item("PurchaseTaxCode")) Then ProductEle.SetAttribute("PurchaseTaxCode", CStr(DR.Item("PurchaseTaxCode")))
+                    If Not IsDBNull(DR.Item("SalesUnit")) Then ProductEle.SetAttribute("SalesUnit", CStr(DR.Item("SalesUnit")))
+                    If Not IsDBNull(DR.Item("SalesPrice")) Then ProductEle.SetAttribute("SalesPrice", CStr(DR.Item("SalesPrice")))
+                    If Not IsDBNull(DR.Item("SalesTaxCode")) Then ProductEle.SetAttribute("SalesTaxCode", CStr(DR.Item("SalesTaxCode")))
+                    If Not IsDBNull(DR.Item("UnsuppliedQuantity")) Then ProductEle.SetAttribute("UnsuppliedQuantity", CStr(DR.Item("UnsuppliedQuantity")))
+                    If Not IsDBNull(DR.Item("Supplied")) Then ProductEle.SetAttribute("Supplied", CStr(DR.Item("Supplied")))
+                    If Not IsDBNull(DR.Item("BulkDescription")) Then ProductEle.SetAttribute("BulkDescription", CStr(DR.Item("BulkDescription")))
+                    If Not IsDBNull(DR.Item("AlphaBatchID")) Then ProductEle.SetAttribute("AlphaBatchID", CStr(DR.Item("AlphaBatchID")))
+                    If Not IsDBNull(DR.Item("HasMultipleUnits")) Then ProductEle.SetAttribute("HasMultipleUnits", CStr(DR.Item("HasMultipleUnits")))
+                    If Not IsDBNull(DR.Item("UOMCode")) Then ProductEle.SetAttribute("UOMCode", CStr(DR.Item("UOMCode")))
+                    If Not IsDBNull(DR.Item("UOMDesc")) Then ProductEle.SetAttribute("UOMDesc", CStr(DR.Item("UOMDesc")))
+                    If Not IsDBNull(DR.Item("BaseUOMQty")) Then ProductEle.SetAttribute("BaseUOMQty", CStr(DR.Item("BaseUOMQty")))
+                    If Not IsDBNull(DR.Item("WareHouse")) Then ProductEle.SetAttribute("WareHouse", CStr(DR.Item("WareHouse")))
+                    If Not IsDBNull(DR.Item("AllowFractions")) Then ProductEle.SetAttribute("AllowFractions", CStr(DR.Item("AllowFractions")))
+                    xD.DocumentElement.AppendChild(ProductEle)
                 Next
                 GetProductXML = xD.OuterXml
                 xD = Nothing
@@ -257,8 +257,6 @@ Partial Public Class IndentHelper
         Dim CostDecimals As String
         Dim PriceDecimals As String
         Dim QuantityDecimals As String
-        Dim l4U As System.Xml.XmlNodeList
-        Dim A4U As System.Xml.XmlElement
         Try
             ' The decimal settings are read for the session's UserStore, not the StoreCode
             ' argument, so formatting follows the logged-in user's store. This needs
@@ -281,67 +279,67 @@ Partial Public Class IndentHelper
             Cmd.Dispose()
             If (DR.HasRows) Then
                 Dim xD As System.Xml.XmlDocument
-                Dim iP As System.Xml.XmlElement
-                Dim uP As System.Xml.XmlDocument
+                Dim ProductEle As System.Xml.XmlElement
+                Dim WareHousesDoc As System.Xml.XmlDocument
                 xD = New System.Xml.XmlDocument
                 xD.LoadXml("<IndentInfo></IndentInfo>")
-                uP = New System.Xml.XmlDocument
-                uP.LoadXml("<WareHouses></WareHouses>")
+                WareHousesDoc = New System.Xml.XmlDocument
+                WareHousesDoc.LoadXml("<WareHouses></WareHouses>")
 
                 Do While (DR.Read())
-                    iP = xD.CreateElement("Product")
-                    If Not DR.IsDBNull(DR.GetOrdinal("ProdType")) Then iP.SetAttribute("ProductType", CStr(DR.GetValue(DR.GetOrdinal("ProdType"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("ProductCode")) Then iP.SetAttribute("ProductCode", CStr(DR.GetValue(DR.GetOrdinal("ProductCode"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("ProductName")) Then iP.SetAttribute("ProductName", CStr(DR.GetValue(DR.GetOrdinal("ProductName"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("AltProdCode")) Then iP.SetAttribute("AltProdCode", CStr(DR.GetValue(DR.GetOrdinal("AltProdCode"))))
+                    ProductEle = xD.CreateElement("Product")
+                    If Not DR.IsDBNull(DR.GetOrdinal("ProdType")) Then ProductEle.SetAttribute("ProductType", CStr(DR.GetValue(DR.GetOrdinal("ProdType"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("ProductCode")) Then ProductEle.SetAttribute("ProductCode", CStr(DR.GetValue(DR.GetOrdinal("ProductCode"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("ProductName")) Then ProductEle.SetAttribute("ProductName", CStr(DR.GetValue(DR.GetOrdinal("ProductName"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("AltProdCode")) Then ProductEle.SetAttribute("AltProdCode", CStr(DR.GetValue(DR.GetOrdinal("AltProdCode"))))
                     ' Format applies the store's precision string to the number. If it were
                     ' "0.00", a MinStock of 12.5 becomes "12.50" and 3 becomes "3.00".
-                    If Not DR.IsDBNull(DR.GetOrdinal("MinStock")) Then iP.SetAttribute("MinStock", Format(DR.GetValue(DR.GetOrdinal("MinStock")), QuantityDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("MaxStock")) Then iP.SetAttribute("MaxStock", Format(DR.GetValue(DR.GetOrdinal("MaxStock")), QuantityDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("Stock")) Then iP.SetAttribute("Stock", Format(DR.GetValue(DR.GetOrdinal("Stock")), QuantityDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("MRP")) Then iP.SetAttribute("MRP", Format(DR.GetValue(DR.GetOrdinal("MRP")), PriceDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("ItemCost")) Then iP.SetAttribute("ItemCost", Format(DR.GetValue(DR.GetOrdinal("ItemCost")), CostDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("PurchasePrice")) Then iP.SetAttribute("PurchasePrice", Format(DR.GetValue(DR.GetOrdinal("PurchasePrice")), CostDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("PurchaseUnit")) Then iP.SetAttribute("PurchaseUnit", Format(DR.GetValue(DR.GetOrdinal("PurchaseUnit")), QuantityDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("PurchaseTaxCode")) Then iP.SetAttribute("PurchaseTaxCode", CStr(DR.GetValue(DR.GetOrdinal("PurchaseTaxCode"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("SalesTaxCode")) Then iP.SetAttribute("SalesTaxCode", CStr(DR.GetValue(DR.GetOrdinal("SalesTaxCode"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("SalePrice")) Then iP.SetAttribute("SalesPrice", Format(DR.GetValue(DR.GetOrdinal("SalePrice")), CostDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("SaleUnit")) Then iP.SetAttribute("SaleUnit", Format(DR.GetValue(DR.GetOrdinal("SaleUnit")), PriceDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("UnitDescription")) Then iP.SetAttribute("UnitDescription", CStr(DR.GetValue(DR.GetOrdinal("UnitDescription"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("MinStock")) Then ProductEle.SetAttribute("MinStock", Format(DR.GetValue(DR.GetOrdinal("MinStock")), QuantityDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("MaxStock")) Then ProductEle.SetAttribute("MaxStock", Format(DR.GetValue(DR.GetOrdinal("MaxStock")), QuantityDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("Stock")) Then ProductEle.SetAttribute("Stock", Format(DR.GetValue(DR.GetOrdinal("Stock")), QuantityDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("MRP")) Then ProductEle.SetAttribute("MRP", Format(DR.GetValue(DR.GetOrdinal("MRP")), PriceDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("ItemCost")) Then ProductEle.SetAttribute("ItemCost", Format(DR.GetValue(DR.GetOrdinal("ItemCost")), CostDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("PurchasePrice")) Then ProductEle.SetAttribute("PurchasePrice", Format(DR.GetValue(DR.GetOrdinal("PurchasePrice")), CostDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("PurchaseUnit")) Then ProductEle.SetAttribute("PurchaseUnit", Format(DR.GetValue(DR.GetOrdinal("PurchaseUnit")), QuantityDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("PurchaseTaxCode")) Then ProductEle.SetAttribute("PurchaseTaxCode", CStr(DR.GetValue(DR.GetOrdinal("PurchaseTaxCode"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("SalesTaxCode")) Then ProductEle.SetAttribute("SalesTaxCode", CStr(DR.GetValue(DR.GetOrdinal("SalesTaxCode"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("SalePrice")) Then ProductEle.SetAttribute("SalesPrice", Format(DR.GetValue(DR.GetOrdinal("SalePrice")), CostDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("SaleUnit")) Then ProductEle.SetAttribute("SaleUnit", Format(DR.GetValue(DR.GetOrdinal("SaleUnit")), PriceDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("UnitDescription")) Then ProductEle.SetAttribute("UnitDescription", CStr(DR.GetValue(DR.GetOrdinal("UnitDescription"))))
                     ' Category, SubCategory and SubCategoryII are written as Department, Class and
                     ' SubClass, and SalePrice below as SalesPrice. Readers of this XML must use
                     ' the new names.
-                    If Not DR.IsDBNull(DR.GetOrdinal("Category")) Then iP.SetAttribute("Department", CStr(DR.GetValue(DR.GetOrdinal("Category"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("SubCategory")) Then iP.SetAttribute("Class", CStr(DR.GetValue(DR.GetOrdinal("SubCategory"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("SubCategoryII")) Then iP.SetAttribute("SubClass", CStr(DR.GetValue(DR.GetOrdinal("SubCategoryII"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("MaxStkLev")) Then iP.SetAttribute("MaxStkLev", Format(DR.GetValue(DR.GetOrdinal("MaxStkLev")), QuantityDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("Remarks")) Then iP.SetAttribute("Remarks", CStr(DR.GetValue(DR.GetOrdinal("Remarks"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("BrandCode")) Then iP.SetAttribute("BrandCode", CStr(DR.GetValue(DR.GetOrdinal("BrandCode"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("DeptCode")) Then iP.SetAttribute("DeptCode", CStr(DR.GetValue(DR.GetOrdinal("DeptCode"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("ClassCode")) Then iP.SetAttribute("ClassCode", CStr(DR.GetValue(DR.GetOrdinal("ClassCode"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("IndProdCode")) Then iP.SetAttribute("IndProdCode", CStr(DR.GetValue(DR.GetOrdinal("IndProdCode"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("MfrCode")) Then iP.SetAttribute("MfrCode", CStr(DR.GetValue(DR.GetOrdinal("MfrCode"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("Category")) Then ProductEle.SetAttribute("Department", CStr(DR.GetValue(DR.GetOrdinal("Category"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("SubCategory")) Then ProductEle.SetAttribute("Class", CStr(DR.GetValue(DR.GetOrdinal("SubCategory"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("SubCategoryII")) Then ProductEle.SetAttribute("SubClass", CStr(DR.GetValue(DR.GetOrdinal("SubCategoryII"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("MaxStkLev")) Then ProductEle.SetAttribute("MaxStkLev", Format(DR.GetValue(DR.GetOrdinal("MaxStkLev")), QuantityDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("Remarks")) Then ProductEle.SetAttribute("Remarks", CStr(DR.GetValue(DR.GetOrdinal("Remarks"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("BrandCode")) Then ProductEle.SetAttribute("BrandCode", CStr(DR.GetValue(DR.GetOrdinal("BrandCode"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("DeptCode")) Then ProductEle.SetAttribute("DeptCode", CStr(DR.GetValue(DR.GetOrdinal("DeptCode"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("ClassCode")) Then ProductEle.SetAttribute("ClassCode", CStr(DR.GetValue(DR.GetOrdinal("ClassCode"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("IndProdCode")) Then ProductEle.SetAttribute("IndProdCode", CStr(DR.GetValue(DR.GetOrdinal("IndProdCode"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("MfrCode")) Then ProductEle.SetAttribute("MfrCode", CStr(DR.GetValue(DR.GetOrdinal("MfrCode"))))
                     ' Unlike the other columns, a null WareHouse still writes the attribute, as
                     ' "0", so every Product element carries it.
-                    If Not DR.IsDBNull(DR.GetOrdinal("WareHouse")) Then iP.SetAttribute("WareHouse", CStr(DR.GetValue(DR.GetOrdinal("WareHouse")))) Else iP.SetAttribute("WareHouse", "0")
+                    If Not DR.IsDBNull(DR.GetOrdinal("WareHouse")) Then ProductEle.SetAttribute("WareHouse", CStr(DR.GetValue(DR.GetOrdinal("WareHouse")))) Else ProductEle.SetAttribute("WareHouse", "0")
                     ' These attributes start as zero or empty so that every Product element has
                     ' the same set for the indent entry to fill in.
-                    iP.SetAttribute("VATAmount", CStr(0))
-                    iP.SetAttribute("Amount", CStr(0))
-                    iP.SetAttribute("Quantity", "")
-                    If Not DR.IsDBNull(DR.GetOrdinal("HasMultipleUnits")) Then iP.SetAttribute("HasMultipleUnits", CStr(DR.GetValue(DR.GetOrdinal("HasMultipleUnits"))))
-                    If Not DR.IsDBNull(DR.GetOrdinal("StockUOM")) Then iP.SetAttribute("StockUOM", Format(DR.GetValue(DR.GetOrdinal("StockUOM")), QuantityDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("IndentUOM")) Then iP.SetAttribute("IndentUOM", Format(DR.GetValue(DR.GetOrdinal("IndentUOM")), QuantityDecimals))
-                    If Not DR.IsDBNull(DR.GetOrdinal("AllowFractions")) Then iP.SetAttribute("AllowFractions", Format(DR.GetValue(DR.GetOrdinal("AllowFractions")), ""))
-                    iP.SetAttribute("UOMCode", "")
-                    iP.SetAttribute("UOMDesc", "")
-                    iP.SetAttribute("UOMBaseQty", "")
-                    xD.DocumentElement.AppendChild(iP)
+                    ProductEle.SetAttribute("VATAmount", CStr(0))
+                    ProductEle.SetAttribute("Amount", CStr(0))
+                    ProductEle.SetAttribute("Quantity", "")
+                    If Not DR.IsDBNull(DR.GetOrdinal("HasMultipleUnits")) Then ProductEle.SetAttribute("HasMultipleUnits", CStr(DR.GetValue(DR.GetOrdinal("HasMultipleUnits"))))
+                    If Not DR.IsDBNull(DR.GetOrdinal("StockUOM")) Then ProductEle.SetAttribute("StockUOM", Format(DR.GetValue(DR.GetOrdinal("StockUOM")), QuantityDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("IndentUOM")) Then ProductEle.SetAttribute("IndentUOM", Format(DR.GetValue(DR.GetOrdinal("IndentUOM")), QuantityDecimals))
+                    If Not DR.IsDBNull(DR.GetOrdinal("AllowFractions")) Then ProductEle.SetAttribute("AllowFractions", Format(DR.GetValue(DR.GetOrdinal("AllowFractions")), ""))
+                    ProductEle.SetAttribute("UOMCode", "")
+                    ProductEle.SetAttribute("UOMDesc", "")
+                    ProductEle.SetAttribute("UOMBaseQty", "")
+                    xD.DocumentElement.AppendChild(ProductEle)
                 Loop
 
                 ' The result is the product document, a "|", then a WareHouses document. Nothing
                 ' is ever added to WareHouses, so that part is always an empty root.
-                GetProduct4BulkIndent = xD.OuterXml + "|" + uP.OuterXml
+                GetProduct4BulkIndent = xD.OuterXml + "|" + WareHousesDoc.OuterXml
                 xD = Nothing
             Else
                 ' A marker string, not XML, is returned when there are no rows. Callers must check

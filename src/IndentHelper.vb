@@ -154,7 +154,7 @@ Partial Public Class IndentHelper
     Public Shared Function GetUnsuppliedProducts(FDate As Object, TDate As Object, IType As Integer, WScode As Integer, ByVal Con As DbConnection) As DataTable
         Dim cmd As DbCommand = Nothing
         Dim da As DbDataAdapter
-        Dim dr As DataTable = New DataTable
+        Dim Dt As DataTable = New DataTable
         Try
             cmd = Factory.CreateCommand(Con)
             With cmd
@@ -176,8 +176,8 @@ Partial Public Class IndentHelper
             ' Fill opens the connection itself if it is closed and returns it to that state
             ' afterwards, unlike the reader methods here. An empty result gives a table with
             ' no rows, not Nothing.
-            da.Fill(dr)
-            Return dr
+            da.Fill(Dt)
+            Return Dt
         Catch ex As Exception
             Throw ex
         Finally
@@ -247,53 +247,53 @@ Partial Public Class IndentHelper
                 Dim xmlDoc As New Xml.XmlDocument
                 xmlDoc.LoadXml("<IndentCopy></IndentCopy>")
                 While dr.Read()
-                    Dim CustomerEle As Xml.XmlElement = xmlDoc.CreateElement("Indent")
+                    Dim IndentEle As Xml.XmlElement = xmlDoc.CreateElement("Indent")
                     If Not dr.IsDBNull(dr.GetOrdinal("IndentDate")) Then
                         ' SetAttribute takes a string, so the value is converted implicitly.
                         ' Dates and numbers therefore come out as current-culture text.
-                        CustomerEle.SetAttribute("IndentDate", dr.GetValue(dr.GetOrdinal("IndentDate")))
+                        IndentEle.SetAttribute("IndentDate", dr.GetValue(dr.GetOrdinal("IndentDate")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("IndentSeries")) Then
-                        CustomerEle.SetAttribute("IndentSeries", dr.GetValue(dr.GetOrdinal("IndentSeries")))
+                        IndentEle.SetAttribute("IndentSeries", dr.GetValue(dr.GetOrdinal("IndentSeries")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("IndentNumber")) Then
-                        CustomerEle.SetAttribute("IndentNumber", dr.GetValue(dr.GetOrdinal("IndentNumber")))
+                        IndentEle.SetAttribute("IndentNumber", dr.GetValue(dr.GetOrdinal("IndentNumber")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("StoreName")) Then
-                        CustomerEle.SetAttribute("StoreName", dr.GetValue(dr.GetOrdinal("StoreName")))
+                        IndentEle.SetAttribute("StoreName", dr.GetValue(dr.GetOrdinal("StoreName")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("WarehouseName")) Then
-                        CustomerEle.SetAttribute("WarehouseName", dr.GetValue(dr.GetOrdinal("WarehouseName")))
+                        IndentEle.SetAttribute("WarehouseName", dr.GetValue(dr.GetOrdinal("WarehouseName")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("NetQuantity")) Then
                         ' The NetQuantity column is written under the attribute name NetQty,
                         ' which is the name readers of this XML see. Here it is formatted with
                         ' PrecisionQty.
-                        CustomerEle.SetAttribute("NetQty", Format(dr.GetValue(dr.GetOrdinal("NetQuantity")), PrecisionQty))
+                        IndentEle.SetAttribute("NetQty", Format(dr.GetValue(dr.GetOrdinal("NetQuantity")), PrecisionQty))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("RegionCode")) Then
-                        CustomerEle.SetAttribute("RegionCode", dr.GetValue(dr.GetOrdinal("RegionCode")))
+                        IndentEle.SetAttribute("RegionCode", dr.GetValue(dr.GetOrdinal("RegionCode")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("StoreCode")) Then
-                        CustomerEle.SetAttribute("StoreCode", dr.GetValue(dr.GetOrdinal("StoreCode")))
+                        IndentEle.SetAttribute("StoreCode", dr.GetValue(dr.GetOrdinal("StoreCode")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("IndentType")) Then
-                        CustomerEle.SetAttribute("IndentType", dr.GetValue(dr.GetOrdinal("IndentType")))
+                        IndentEle.SetAttribute("IndentType", dr.GetValue(dr.GetOrdinal("IndentType")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("Remarks")) Then
-                        CustomerEle.SetAttribute("Remarks", dr.GetValue(dr.GetOrdinal("Remarks")))
+                        IndentEle.SetAttribute("Remarks", dr.GetValue(dr.GetOrdinal("Remarks")))
                     End If
 
-                    xmlDoc.DocumentElement.AppendChild(CustomerEle)
+                    xmlDoc.DocumentElement.AppendChild(IndentEle)
                 End While
 
                 GetIndentCopyHeaderXML = xmlDoc.OuterXml
@@ -346,50 +346,50 @@ Partial Public Class IndentHelper
                 Dim xmlDoc As New Xml.XmlDocument
                 xmlDoc.LoadXml("<IndentCopy></IndentCopy>")
                 While dr.Read()
-                    Dim CustomerEle As Xml.XmlElement = xmlDoc.CreateElement("Indent")
+                    Dim IndentEle As Xml.XmlElement = xmlDoc.CreateElement("Indent")
                     If Not dr.IsDBNull(dr.GetOrdinal("IndentDate")) Then
-                        CustomerEle.SetAttribute("IndentDate", dr.GetValue(dr.GetOrdinal("IndentDate")))
+                        IndentEle.SetAttribute("IndentDate", dr.GetValue(dr.GetOrdinal("IndentDate")))
                     End If
                     If Not dr.IsDBNull(dr.GetOrdinal("IndentTime")) Then
-                        CustomerEle.SetAttribute("IndentTime", dr.GetValue(dr.GetOrdinal("IndentTime")))
+                        IndentEle.SetAttribute("IndentTime", dr.GetValue(dr.GetOrdinal("IndentTime")))
                     End If
                     If Not dr.IsDBNull(dr.GetOrdinal("IndentSeries")) Then
-                        CustomerEle.SetAttribute("IndentSeries", dr.GetValue(dr.GetOrdinal("IndentSeries")))
+                        IndentEle.SetAttribute("IndentSeries", dr.GetValue(dr.GetOrdinal("IndentSeries")))
 
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("IndentNumber")) Then
-                        CustomerEle.SetAttribute("IndentNumber", dr.GetValue(dr.GetOrdinal("IndentNumber")))
+                        IndentEle.SetAttribute("IndentNumber", dr.GetValue(dr.GetOrdinal("IndentNumber")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("StoreName")) Then
-                        CustomerEle.SetAttribute("StoreName", dr.GetValue(dr.GetOrdinal("StoreName")))
+                        IndentEle.SetAttribute("StoreName", dr.GetValue(dr.GetOrdinal("StoreName")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("WarehouseName")) Then
-                        CustomerEle.SetAttribute("WarehouseName", dr.GetValue(dr.GetOrdinal("WarehouseName")))
+                        IndentEle.SetAttribute("WarehouseName", dr.GetValue(dr.GetOrdinal("WarehouseName")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("NetQuantity")) Then
                         ' Unlike the on-screen header, NetQty is written unformatted, so the
                         ' print layout receives the database value as converted text.
-                        CustomerEle.SetAttribute("NetQty", dr.GetValue(dr.GetOrdinal("NetQuantity")))
+                        IndentEle.SetAttribute("NetQty", dr.GetValue(dr.GetOrdinal("NetQuantity")))
                     End If
 
                     If Not dr.IsDBNull(dr.GetOrdinal("TotalAmount")) Then
-                        CustomerEle.SetAttribute("TotalAmount", dr.GetValue(dr.GetOrdinal("TotalAmount")))
+                        IndentEle.SetAttribute("TotalAmount", dr.GetValue(dr.GetOrdinal("TotalAmount")))
                     End If
                     If Not dr.IsDBNull(dr.GetOrdinal("UserName")) Then
-                        CustomerEle.SetAttribute("UserName", dr.GetValue(dr.GetOrdinal("UserName")))
+                        IndentEle.SetAttribute("UserName", dr.GetValue(dr.GetOrdinal("UserName")))
                     End If
                     If Not dr.IsDBNull(dr.GetOrdinal("ApprovedBy")) Then
-                        CustomerEle.SetAttribute("ApprovedBy", dr.GetValue(dr.GetOrdinal("ApprovedBy")))
+                        IndentEle.SetAttribute("ApprovedBy", dr.GetValue(dr.GetOrdinal("ApprovedBy")))
                     End If
                     If Not dr.IsDBNull(dr.GetOrdinal("Remarks")) Then
-                        CustomerEle.SetAttribute("Remarks", dr.GetValue(dr.GetOrdinal("Remarks")))
+                        IndentEle.SetAttribute("Remarks", dr.GetValue(dr.GetOrdinal("Remarks")))
                     End If
 
-                    xmlDoc.DocumentElement.AppendChild(CustomerEle)
+                    xmlDoc.DocumentElement.AppendChild(IndentEle)
                 End While
 
                 GetIndentCopyHeader4Print = xmlDoc.OuterXml

@@ -282,10 +282,6 @@ Namespace Fennoren.Shopaid.Data4Sql
         End Property
     End Class
 
-    ''' <summary>Declared by IndentHelper.GetStateSpecificTaxXML; never loaded there.</summary>
-    Public Class StateTaxCategoryLink
-    End Class
-
     Public Class Setup
         Inherits DataObject
         ''' <summary>The Information of Setup row 1.</summary>
