@@ -49,7 +49,7 @@ Public Class RIndentList
         Me.XrTableCell10 = New DevExpress.XtraReports.UI.XRTableCell()
         Me.XrTableCell1 = New DevExpress.XtraReports.UI.XRTableCell()
         Me.XrTableCell6 = New DevExpress.XtraReports.UI.XRTableCell()
-        Me.ewr = New DevExpress.XtraReports.UI.XRTableCell()
+        Me.XrTableCell7 = New DevExpress.XtraReports.UI.XRTableCell()
         Me.XrTableCell5 = New DevExpress.XtraReports.UI.XRTableCell()
         Me.XrTableCell4 = New DevExpress.XtraReports.UI.XRTableCell()
         Me.PageFooter = New DevExpress.XtraReports.UI.PageFooterBand()
@@ -187,7 +187,7 @@ Public Class RIndentList
         '
         'XrTableRow5
         '
-        Me.XrTableRow5.Cells.AddRange(New DevExpress.XtraReports.UI.XRTableCell() {Me.XrTableCell2, Me.XrTableCell10, Me.XrTableCell1, Me.XrTableCell6, Me.ewr, Me.XrTableCell5, Me.XrTableCell4})
+        Me.XrTableRow5.Cells.AddRange(New DevExpress.XtraReports.UI.XRTableCell() {Me.XrTableCell2, Me.XrTableCell10, Me.XrTableCell1, Me.XrTableCell6, Me.XrTableCell7, Me.XrTableCell5, Me.XrTableCell4})
         Me.XrTableRow5.Name = "XrTableRow5"
         Me.XrTableRow5.Size = New System.Drawing.Size(825, 25)
         '
@@ -240,17 +240,17 @@ Public Class RIndentList
         Me.XrTableCell6.Size = New System.Drawing.Size(17, 25)
         Me.XrTableCell6.StylePriority.UseBorders = False
         '
-        'ewr
+        'XrTableCell7
         '
-        Me.ewr.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ewr.Location = New System.Drawing.Point(417, 0)
-        Me.ewr.Name = "ewr"
-        Me.ewr.Padding = New DevExpress.XtraPrinting.PaddingInfo(2, 2, 0, 0, 100.0!)
-        Me.ewr.Size = New System.Drawing.Size(233, 25)
-        Me.ewr.StylePriority.UseFont = False
-        Me.ewr.StylePriority.UseTextAlignment = False
-        Me.ewr.Text = "ProductName"
-        Me.ewr.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
+        Me.XrTableCell7.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrTableCell7.Location = New System.Drawing.Point(417, 0)
+        Me.XrTableCell7.Name = "XrTableCell7"
+        Me.XrTableCell7.Padding = New DevExpress.XtraPrinting.PaddingInfo(2, 2, 0, 0, 100.0!)
+        Me.XrTableCell7.Size = New System.Drawing.Size(233, 25)
+        Me.XrTableCell7.StylePriority.UseFont = False
+        Me.XrTableCell7.StylePriority.UseTextAlignment = False
+        Me.XrTableCell7.Text = "ProductName"
+        Me.XrTableCell7.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
         '
         'XrTableCell5
         '
@@ -486,7 +486,7 @@ Public Class RIndentList
     Friend WithEvents XrLabel3 As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents XrTableCell1 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents XrTableCell6 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents ewr As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents XrTableCell7 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents XrTableCell5 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents XrTableCell4 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents XrTableCell3 As DevExpress.XtraReports.UI.XRTableCell

@@ -48,7 +48,7 @@ Partial Class RIndentSummary
         Me.cellSentQty = New DevExpress.XtraReports.UI.XRTableCell()
         Me.cellMRP = New DevExpress.XtraReports.UI.XRTableCell()
         Me.cellNetStkRequested = New DevExpress.XtraReports.UI.XRTableCell()
-        Me.cellNetStkReceived = New DevExpress.XtraReports.UI.XRTableCell()
+        Me.cellNetStkSent = New DevExpress.XtraReports.UI.XRTableCell()
         Me.XrLabel1 = New DevExpress.XtraReports.UI.XRLabel()
         Me.cellIndentList = New DevExpress.XtraReports.UI.XRLabel()
         Me.XrLabel2 = New DevExpress.XtraReports.UI.XRLabel()
@@ -85,7 +85,7 @@ Partial Class RIndentSummary
         '
         'XrTableRow6
         '
-        Me.XrTableRow6.Cells.AddRange(New DevExpress.XtraReports.UI.XRTableCell() {Me.cellProductName, Me.cellManufacturerName, Me.cellAltProdCodes, Me.cellUnit, Me.cellPurchaseUnit, Me.cellIndentQty, Me.cellSentQty, Me.cellMRP, Me.cellNetStkRequested, Me.cellNetStkReceived})
+        Me.XrTableRow6.Cells.AddRange(New DevExpress.XtraReports.UI.XRTableCell() {Me.cellProductName, Me.cellManufacturerName, Me.cellAltProdCodes, Me.cellUnit, Me.cellPurchaseUnit, Me.cellIndentQty, Me.cellSentQty, Me.cellMRP, Me.cellNetStkRequested, Me.cellNetStkSent})
         Me.XrTableRow6.Name = "XrTableRow6"
         Me.XrTableRow6.Size = New System.Drawing.Size(825, 22)
         '
@@ -376,14 +376,14 @@ Partial Class RIndentSummary
         Me.cellNetStkRequested.StylePriority.UseTextAlignment = False
         Me.cellNetStkRequested.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         '
-        'cellNetStkReceived
+        'cellNetStkSent
         '
-        Me.cellNetStkReceived.Location = New System.Drawing.Point(759, 0)
-        Me.cellNetStkReceived.Name = "cellNetStkReceived"
-        Me.cellNetStkReceived.Padding = New DevExpress.XtraPrinting.PaddingInfo(2, 2, 0, 0, 100.0!)
-        Me.cellNetStkReceived.Size = New System.Drawing.Size(66, 22)
-        Me.cellNetStkReceived.StylePriority.UseTextAlignment = False
-        Me.cellNetStkReceived.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
+        Me.cellNetStkSent.Location = New System.Drawing.Point(759, 0)
+        Me.cellNetStkSent.Name = "cellNetStkSent"
+        Me.cellNetStkSent.Padding = New DevExpress.XtraPrinting.PaddingInfo(2, 2, 0, 0, 100.0!)
+        Me.cellNetStkSent.Size = New System.Drawing.Size(66, 22)
+        Me.cellNetStkSent.StylePriority.UseTextAlignment = False
+        Me.cellNetStkSent.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         '
         'XrLabel1
         '
@@ -541,7 +541,7 @@ Partial Class RIndentSummary
     Friend WithEvents cellSentQty As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents cellMRP As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents cellNetStkRequested As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents cellNetStkReceived As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents cellNetStkSent As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents cellIndentList As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents XrLabel1 As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents cellFromDate As DevExpress.XtraReports.UI.XRLabel
