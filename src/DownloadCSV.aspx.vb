@@ -13,9 +13,8 @@ Partial Public Class DownloadCSV
     Private Type, DateType, StoreCode, regionCode, ZoneCode As Object
     Private AllRegion, AllZones, AllStores As Boolean
     Private Status As String
-    Private WarehouseCode, LoggedUser, LoggedStore As Object
-    Private PageTitle, PageTitle1, TitleName, ErrorCheck As String
-    Private UserName As String
+    Private WarehouseCode, LoggedUser As Object
+    Private PageTitle, TitleName As String
     Private StoreName As String
     Private RegionName As String
     Private ZoneName As String
@@ -25,11 +24,8 @@ Partial Public Class DownloadCSV
     Private R As Region
     Dim csv As String = ""
     Dim Cmd As DbCommand = Nothing
-    Dim Adp As DbDataAdapter = Nothing
-    Dim DS As New DataSet
     Dim Rdr As DbDataReader = Nothing
     Private Params As Hashtable
-    Private LoginStoreCode As Object
 
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
@@ -79,11 +75,9 @@ Partial Public Class DownloadCSV
             StoreName = ViewState("StoreName")
             Status = ViewState("Status")
             Type = ViewState("Type")
-            UserName = ViewState(("UserName"))
             LoggedUser = ViewState("LoggedUser")
             DateType = ViewState("DateType")
 
-            ErrorCheck = "3"
             If AllZones Then
                 ZoneCode = DBNull.Value
             Else
@@ -117,7 +111,6 @@ Partial Public Class DownloadCSV
                 S = New Store("StoreCode= @StoreCode", Con, Nothing, False, DBRowLockType.Read_LockNoWait, False, Params)
             End If
 
-            ErrorCheck = "4"
             If Not AllZones AndAlso Not AllRegion AndAlso Not AllStores Then
                 If S.IsWarehouse Then
                     WarehouseCode = StoreCode
@@ -129,7 +122,6 @@ Partial Public Class DownloadCSV
                 WarehouseCode = DBNull.Value
             End If
 
-            ErrorCheck = "5"
             If Not AllStores AndAlso Not S.IsWarehouse Then StoreName = S.StoreName
             If Not AllRegion Then
                 Params = New Hashtable
@@ -138,14 +130,13 @@ Partial Public Class DownloadCSV
                 RegionName = R.RegionName
             End If
 
-            ErrorCheck = "6"
             TitleName = "<br/>" + "Indent List Report"
             PageTitle = IndentHelper.GetGridTitle(Con, TitleName, ZoneCode, ZoneName, regionCode, RegionName, StoreCode, StoreName)
             Me.PageTitle = PageTitle + "<br/>" + "From : " + Format(CDate(fromDate), "dd/MM/yyyy") + "&nbsp;&nbsp;&nbsp;" + "To : " + Format(CDate(toDate), "dd/MM/yyyy")
             PageTitle = PageTitle.Replace("<br/>", vbCrLf)
             PageTitle = PageTitle.Replace("&nbsp;", " ")
 
-            Dim LoadEancode As Integer = 1
+            Dim LoadEancode As Integer
             LoadEancode = CInt(Helper.GetOptionValue4ParamKey("LoadEANCode4CSV", CInt(LoggedUser), Con, Nothing))
 
 
@@ -170,13 +161,9 @@ Partial Public Class DownloadCSV
             ElseIf DateType = 2 Then
                 Cmd.CommandText = "ssp_IndentList_DeliveryDatewise"
             End If
-            ErrorCheck = "7"
-            Adp = Helper.GetDataAdapter
-            Adp.SelectCommand = Cmd
             Cmd.CommandTimeout = 0
             Rdr = Cmd.ExecuteReader
 
-            Dim filename As String = Request.Form("filename")
             If Rdr.HasRows Then
                 Response.ContentType = "application/text"
                 Response.AddHeader("Content-Disposition", "attachment; filename=IndentList.csv")

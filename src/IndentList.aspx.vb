@@ -54,7 +54,7 @@ Public Class IndentList
 
             If Not IsPostBack Then
                 Try
-                    Con = CType(Helper.GetConnection(), System.Data.Common.DbConnection)
+                    Con = Helper.GetConnection()
                     ' Calling Open on a connection that is already open throws, so it is opened
                     ' only when needed.
                     If Not Con.State = ConnectionState.Open Then Con.Open()
@@ -126,7 +126,7 @@ Public Class IndentList
                     End If
 
                     ' This must follow the Select Case, because it reads IsStoreSpecfic.
-                    UserStr = CStr(Helper.GetReportRights(IsStoreSpecfic))
+                    UserStr = Helper.GetReportRights(IsStoreSpecfic)
                     ' UserStr goes inside single quotes unescaped, so it must not contain a quote.
                     Script = "<script language='javascript'>var g_ReportRights='" & UserStr & "';</script>"
                     ClientScript.RegisterClientScriptBlock(Me.GetType(), "ClientScript", Script)
@@ -134,7 +134,6 @@ Public Class IndentList
                     hdnUserName.Value = CStr(Session("LoggedUser"))
                     hdnLoggedUser.Value = CStr(Session("UserStore"))
 
-                    objStore = Nothing
                     Params = New Hashtable
                     Params.Add("StoreCode", Factory.CreateParameter(Con, "StoreCode", Session("UserStore")))
                     objStore = New Data4Sql.Store("StoreCode= @StoreCode", Con, Nothing, False, DBRowLockType.NoLock, False, Params)

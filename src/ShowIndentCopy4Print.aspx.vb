@@ -19,7 +19,7 @@ Partial Public Class ShowIndentCopy4Print
 
     Dim Con As System.Data.Common.DbConnection
     Private RIndent As RIndentCopy
-    Dim IndNumber, IndNo, IndDate, IndSeries, IndSCode, Indrcode As String
+    Dim IndNumber, IndDate, IndSeries, IndSCode, Indrcode As String
     Dim Status As String
 
 
@@ -28,14 +28,12 @@ Partial Public Class ShowIndentCopy4Print
     Dim HeaderXML As XmlDocument
     Dim DetailXML As XmlDocument
     Dim IndentHeaderNode As XmlNode
-    Dim ProductNode As XmlNode
-    Dim ProductNodes As XmlNodeList
     Dim IndHeader As String
     Dim IndDetail As String
     Dim SR As StringReader
     Dim DS As DataSet
     Dim ClientName As String
-    Dim PCount, Pc As Integer
+    Dim PCount As Integer
     Dim StoreDetails As String
     Dim StoreXML As XmlDocument
     Dim StoreNode As XmlNode
@@ -95,7 +93,6 @@ Partial Public Class ShowIndentCopy4Print
             DetailXML = New XmlDocument()
             DetailXML.LoadXml(IndDetail)
             IndentHeaderNode = HeaderXML.DocumentElement.SelectSingleNode("//IndentCopy/Indent")
-            ProductNodes = DetailXML.DocumentElement.SelectNodes("//IndentDetails/IndentDetail")
 
             RIndent = New RIndentCopy()
 
@@ -104,13 +101,12 @@ Partial Public Class ShowIndentCopy4Print
             DS.ReadXml(SR)
             DS.Tables(0).TableName = "Products"
             PCount = DS.Tables(0).Rows.Count
-            Pc = PCount Mod 20
 
             If PCount < 20 Then
-                Dim Rows As DataRow
+                Dim Row As DataRow
                 For i As Integer = 1 To 20 - PCount
-                    Rows = DS.Tables(0).NewRow
-                    DS.Tables(0).Rows.Add(Rows)
+                    Row = DS.Tables(0).NewRow
+                    DS.Tables(0).Rows.Add(Row)
                 Next
             End If
 
@@ -156,14 +152,14 @@ Partial Public Class ShowIndentCopy4Print
             RIndent.cellType.Text = ViewState("Type").ToUpper
             RIndent.lblTitle.Text = StoreInfo.ToString()
             RIndent.cellIndentNo.Text = ": " & (IndSeries & "/ " & StoreNode.Attributes("StoreAbbrevation").Value & "/ " & IndNumber)
-            RIndent.cellDate.Text = ": " & (IndentHeaderNode.Attributes("IndentDate").Value.ToString)
+            RIndent.cellDate.Text = ": " & (IndentHeaderNode.Attributes("IndentDate").Value)
 
 
-            RIndent.cellFromStore.Text = ": " & (IndentHeaderNode.Attributes("StoreName").Value.ToString)
+            RIndent.cellFromStore.Text = ": " & (IndentHeaderNode.Attributes("StoreName").Value)
             If IndentHeaderNode.Attributes("WarehouseName").Value <> "" Then
-                RIndent.cellToStore.Text = ": " & (IndentHeaderNode.Attributes("WarehouseName").Value.ToString)
+                RIndent.cellToStore.Text = ": " & (IndentHeaderNode.Attributes("WarehouseName").Value)
             End If
-            RIndent.cellRemarks.Text = ": " & (IndentHeaderNode.Attributes("Remarks").Value.ToString)
+            RIndent.cellRemarks.Text = ": " & (IndentHeaderNode.Attributes("Remarks").Value)
 
             RIndent.DataSource = DS
             RIndent.DataMember = "Products"
@@ -187,7 +183,7 @@ Partial Public Class ShowIndentCopy4Print
             rptViewer.Visible = True
         Catch ex As Exception
             rptViewer.Visible = False
-            Response.Write(Helper.FormatErrorMessage(ex, ErrorMsgFormat.Html).ToString)
+            Response.Write(Helper.FormatErrorMessage(ex, ErrorMsgFormat.Html))
             rptToolbar.Visible = False
             Reporttoolbar1.Visible = False
 

@@ -62,9 +62,6 @@ Public Class ShowIndentList
     Private WarehouseCode As Object
     Private LoggedUser As Object
     Private PageTitle, PageTitle1, TitleName, Precision, Precision4Qty As String
-    Private ErrorCheck As String
-    Private CanExport As Integer
-    Private I As Integer = 0
     Private RS As ReportSettings
     Private LayoutData As String
     Private UserName As String
@@ -142,7 +139,6 @@ Public Class ShowIndentList
             DateType = Me.ViewState("DateType")
             RegionName = CStr(Me.ViewState("RegionName"))
             StoreName = CStr(Me.ViewState("StoreName"))
-            ErrorCheck = "3"
             If AllZones = True Then
                 ZoneCode = DBNull.Value
             Else
@@ -183,7 +179,6 @@ Public Class ShowIndentList
                 S = New Store("StoreCode= @StoreCode", Con, Nothing, False, DBRowLockType.RowLock, False, Hash)
             End If
 
-            ErrorCheck = "4"
             If (AllZones = False) AndAlso (AllRegions = False) AndAlso (AllStores = False) Then
                 If S.IsWarehouse = True Then
                     WarehouseCode = StoreCode
@@ -195,7 +190,6 @@ Public Class ShowIndentList
                 WarehouseCode = DBNull.Value
             End If
 
-            ErrorCheck = "5"
             If (AllStores = False) AndAlso (S.IsWarehouse = False) Then
                 StoreName = S.StoreName
             End If
@@ -207,7 +201,6 @@ Public Class ShowIndentList
                 RegionName = R.RegionName
             End If
 
-            ErrorCheck = "6"
             Param = If((AllStores = False) AndAlso (AllRegions = False), IIf(S.IsWarehouse, WarehouseCode, StoreCode), DBNull.Value)
             Precision = Helper.GetStorePrecision(Con, AllStores, Param, AllRegions, regionCode, False, Nothing, 0)
             Precision4Qty = Helper.GetPrecision4Qty(Con, AllStores, Param, AllRegions, regionCode, False, Nothing, 0)
@@ -310,15 +303,10 @@ Public Class ShowIndentList
                 End If
 
                 Try
-                    ErrorCheck = "11-BindGrid()"
                     Cdn = "ReportName='Indent.IndentList' AND UserName = '" & Replace(UserName, "'", "''") & "'"
-                    ErrorCheck = "12-BindGrid()"
                     RS = New ReportSettings(Cdn, Con)
-                    ErrorCheck = "13-BindGrid()"
                     LayoutData = RS.Settings
-                    ErrorCheck = "14-BindGrid()"
                     IndentList.LoadClientLayout(LayoutData)
-                    ErrorCheck = "15-BindGrid()"
                 Catch ex As ReportSettingsNotFoundException
                 End Try
             End If
@@ -353,7 +341,6 @@ Public Class ShowIndentList
     End Sub
 
     Protected Sub IndentList_DataBound(ByVal sender As Object, ByVal e As System.EventArgs) Handles IndentList.DataBound
-        ErrorCheck = "DataBound"
         TryCast(DirectCast(sender, ASPxGridView).Columns("IndentQuantity"), GridViewDataColumn).PropertiesEdit.DisplayFormatString = Precision4Qty
         TryCast(DirectCast(sender, ASPxGridView).Columns("SentQuantity"), GridViewDataColumn).PropertiesEdit.DisplayFormatString = Precision4Qty
         TryCast(DirectCast(sender, ASPxGridView).Columns("MRP"), GridViewDataColumn).PropertiesEdit.DisplayFormatString = Precision
@@ -363,19 +350,15 @@ Public Class ShowIndentList
 
     Private Sub Export(ByVal saveAs As Boolean)
         Try
-            Dim contentType As String = ""
             Dim fileName As String = "IndentList"
             PageTitle1 = PageTitle.Replace("<br/>", ControlChars.CrLf)
             IndentList.SettingsText.Title = PageTitle1.Replace("&nbsp;", " ")
             Select Case listExportFormat.SelectedIndex
                 Case 0
-                    contentType = "application/pdf"
                     ASPxGridViewExporter1.WritePdfToResponse(fileName, saveAs)
                 Case 1
-                    contentType = "application/ms-excel"
                     ASPxGridViewExporter1.WriteXlsToResponse(fileName, saveAs)
                 Case 2
-                    contentType = "text/enriched"
                     ASPxGridViewExporter1.WriteRtfToResponse(fileName, saveAs)
             End Select
         Catch ex As Exception

@@ -130,7 +130,7 @@ Partial Public Class ShowIndentListPivot
                 Dim exportBytes As Byte()
                 Dim ContentType As String = ""
                 Dim FileName As String = ""
-                Dim Attachment As String
+                Dim Disposition As String
 
                 Select Case ddlExportFormat.SelectedIndex
                     Case 0
@@ -160,15 +160,15 @@ Partial Public Class ShowIndentListPivot
                 End Select
                 exportBytes = ms.ToArray()
                 If saveAs Then
-                    Attachment = "attachment"
+                    Disposition = "attachment"
                 Else
-                    Attachment = "inline"
+                    Disposition = "inline"
                 End If
                 Response.Clear()
                 Response.Buffer = False
                 Response.AppendHeader("Content-Type", ContentType)
                 Response.AppendHeader("Content-Transfer-Encoding", "binary")
-                Response.AppendHeader("Content-Disposition", (Attachment & "; filename=") + FileName)
+                Response.AppendHeader("Content-Disposition", (Disposition & "; filename=") + FileName)
                 Response.BinaryWrite(exportBytes)
                 Response.End()
             End Using

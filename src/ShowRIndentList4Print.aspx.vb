@@ -48,7 +48,7 @@ Public Class ShowRIndentList4Print
             End If
             FDate = CType(Me.ViewState("FromDate"), String)
             TDate = CType(Me.ViewState("ToDate"), String)
-            WCode = CType(Me.ViewState("WareHouse"), Object)
+            WCode = Me.ViewState("WareHouse")
             ' A missing Type converts to 0, which is reported as "Pending".
             Status = CType(Me.ViewState("Type"), Integer)
 
@@ -174,7 +174,7 @@ Public Class ShowRIndentList4Print
 
         Catch ex As Exception
             Me.rptViewer.Visible = False
-            Response.Write(Helper.FormatErrorMessage(ex, ErrorMsgFormat.HTML_Format).ToString)
+            Response.Write(Helper.FormatErrorMessage(ex, ErrorMsgFormat.HTML_Format))
             Me.rptToolbar.Visible = False
             Me.Reporttoolbar1.Visible = False
         Finally

@@ -168,48 +168,48 @@ Public Class ShowTransferOutPivot
                 ASPxPivotGridExporter1.OptionsPrint.PrintColumnHeaders = DevExpress.Utils.DefaultBoolean.True
                 ASPxPivotGridExporter1.OptionsPrint.PrintRowHeaders = DevExpress.Utils.DefaultBoolean.True
                 ASPxPivotGridExporter1.OptionsPrint.PrintDataHeaders = DevExpress.Utils.DefaultBoolean.True
-                Dim FileType As String = ""
+                Dim ContentType As String = ""
                 Dim FileName As String = ""
                 Select Case ddlExportFormat.SelectedIndex
                     Case 0
-                        FileType = "application/pdf"
+                        ContentType = "application/pdf"
                         FileName = "PivotTable.pdf"
                         ASPxPivotGridExporter1.ExportToPdf(stream)
                     Case 1
-                        FileType = "application/vnd.ms-excel"
+                        ContentType = "application/vnd.ms-excel"
                         FileName = "PivotTable.xls"
                         ASPxPivotGridExporter1.ExportToXls(stream)
                     Case 2
-                        FileType = "multipart/related"
+                        ContentType = "multipart/related"
                         FileName = "PivotTable.mht"
                         ASPxPivotGridExporter1.ExportToMht(stream, "utf-8", "TransferOutPivot", True)
                     Case 3
-                        FileType = "application/rtf"
+                        ContentType = "application/rtf"
                         FileName = "PivotTable.rtf"
                         ASPxPivotGridExporter1.ExportToRtf(stream)
                     Case 4
-                        FileType = "text/plain"
+                        ContentType = "text/plain"
                         FileName = "PivotTable.txt"
                         ASPxPivotGridExporter1.ExportToText(stream)
                     Case 5
-                        FileType = "text/html"
+                        ContentType = "text/html"
                         FileName = "PivotTable.htm"
                         ASPxPivotGridExporter1.ExportToHtml(stream, "utf-8", "TransferOutPivot", True)
                 End Select
                 Dim bytes() As Byte = stream.ToArray()
 
-                Dim content As String
+                Dim Disposition As String
                 If saveAs Then
-                    content = "attachment"
+                    Disposition = "attachment"
                 Else
-                    content = "inline"
+                    Disposition = "inline"
                 End If
                 With Response
                     .Clear()
                     .Buffer = False
-                    .AppendHeader("Content-Type", FileType)
+                    .AppendHeader("Content-Type", ContentType)
                     .AppendHeader("Content-Transfer-Encoding", "binary")
-                    .AppendHeader("Content-Disposition", content & "; filename=" & FileName)
+                    .AppendHeader("Content-Disposition", Disposition & "; filename=" & FileName)
                     .BinaryWrite(bytes)
                     .End()
                 End With

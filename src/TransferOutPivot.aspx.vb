@@ -11,7 +11,7 @@ Partial Class TransferOutPivot
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim Cn As DbConnection
-        Dim Message As String
+        Dim Script As String
         Dim UserName As String
         Try
             If Not Helper.IsValidSession(Request, Application) Then
@@ -29,8 +29,8 @@ Partial Class TransferOutPivot
             End If
             UserName = Session("LoggedUser")
             ' Encoding stops quotes in the user name from ending the script string.
-            Message = "<script language='javascript'>var g_UserName='" & HttpUtility.JavaScriptStringEncode(UserName) & "';</script>"
-            ClientScript.RegisterClientScriptBlock(Me.GetType, "ClientScript", Message)
+            Script = "<script language='javascript'>var g_UserName='" & HttpUtility.JavaScriptStringEncode(UserName) & "';</script>"
+            ClientScript.RegisterClientScriptBlock(Me.GetType, "ClientScript", Script)
 
         Catch ex As Exception
             ' Errors go to the hidden field instead of failing the page.
